@@ -1,0 +1,4 @@
+Partial Class ctimermain
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class options
+    Inherits System.Windows.Forms.Form
+
+End Class

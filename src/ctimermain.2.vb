@@ -457,7 +457,7 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub tsbswstart_Click(sender As Object, e As EventArgs)
+    Private Sub tsbswstart_Click(sender As Object, e As EventArgs) Handles tsbswstart.Click
         ' The start button toggles: while running and not paused, a click stops the stopwatch
         ' instead of starting it.
         If sw.IsRunning = True And tsbswpause.Checked = False Then
@@ -483,7 +483,7 @@ Partial Public Class ctimermain
 
     End Sub
 
-    Private Sub tsbswpause_Click(sender As Object, e As EventArgs)
+    Private Sub tsbswpause_Click(sender As Object, e As EventArgs) Handles tsbswpause.Click
 
         ' The pause button records splits. The first split has no earlier lap, so total elapsed
         ' fills both columns. Later splits show the time since the previous split, and then
@@ -543,7 +543,7 @@ Partial Public Class ctimermain
 
     End Sub
 
-    Private Sub tsbswreset_Click(sender As Object, e As EventArgs)
+    Private Sub tsbswreset_Click(sender As Object, e As EventArgs) Handles tsbswreset.Click
 
         sw.Reset()
         swsplit.Stop()

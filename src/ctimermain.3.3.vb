@@ -19,7 +19,7 @@ Partial Public Class ctimermain
     Friend WithEvents mnuaddpresetpop As System.Windows.Forms.ToolStripMenuItem
     Dim objMutex As Mutex
     Dim overpanel As Boolean
-    Private Sub ctimermain_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub ctimermain_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim pvalue, pas, pv As String
         Dim os As OperatingSystem = Environment.OSVersion
         pvalue = "/preset="
@@ -454,7 +454,7 @@ Partial Public Class ctimermain
     End Sub
 
 
-    Private Sub ctimermain_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ctimermain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         If My.Settings.autoupdatecheck = True Then
             Web_update.Main(True)
         End If
@@ -488,7 +488,7 @@ Partial Public Class ctimermain
     ''' Popup entries are text-only copies. A click is routed to the first mnupresets item with the
     ''' same text, so duplicate names always run the first.
     ''' </summary>
-    Private Sub mnupresetpop_ItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub mnupresetpop_ItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnupresetpop.ItemClicked
         For Each it As ToolStripItem In mnupresets.DropDownItems
             If it.Text = e.ClickedItem.Text Then
                 it.PerformClick()
@@ -497,7 +497,7 @@ Partial Public Class ctimermain
         Next
     End Sub
 
-    Private Sub mnupresetpop_Opening(sender As System.Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub mnupresetpop_Opening(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles mnupresetpop.Opening
         ' A preset can be added only when the time is not 0:00:00.
         If ctudhour.Value > 0 Or ctudmin.Value > 0 Or ctudsec.Value > 0 Then
 
@@ -538,7 +538,7 @@ Partial Public Class ctimermain
         Return byte_array
     End Function
 
-    Sub ctimermain_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Sub ctimermain_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.Control = True AndAlso My.Settings.opacity = True Then
             Select Case e.KeyCode
                 Case Keys.OemMinus
@@ -583,7 +583,7 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub ctimermain_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ctimermain_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         If My.Settings.opacity = True Then
 
             ' Any delta that is not positive, including 0, counts as a downward turn.

@@ -69,7 +69,7 @@ Partial Public Class ctimermain
             TopMost = True
         End If
     End Sub
-    Private Sub tsbmanagealarms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsbmanagealarms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbmanagealarms.Click
         TopMost = False
         visualization.TopMost = False
         managealarms.ShowDialog(Me)
@@ -81,11 +81,11 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuswclipcopy.Click
         Clipboard.SetText(Me.lblswtime.Text)
     End Sub
 
-    Private Sub mnupref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnupref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupref.Click
         TopMost = False
         visualization.TopMost = False
         options.StartPosition = FormStartPosition.CenterParent
@@ -111,9 +111,9 @@ Partial Public Class ctimermain
     ''' Other modes' toolstrips are unmerged first so that only the active mode's buttons are merged
     ''' into ts.
     ''' </summary>
-    Private Sub mnumodect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ToolStripManager.RevertMerge(ToolStripsw)
-        ToolStripManager.RevertMerge(ToolStripac)
+    Private Sub mnumodect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnumodect.Click
+        ToolStripManager.RevertMerge(ToolStripsw, ts)
+        ToolStripManager.RevertMerge(ToolStripac, ts)
         My.Settings.mode = "countdown"
         Dim mdi As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
         CheckMenuItem(mnumode, mdi)
@@ -132,9 +132,9 @@ Partial Public Class ctimermain
         ToolStripManager.Merge(ts, ToolStripct)
     End Sub
 
-    Private Sub mnumodeac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ToolStripManager.RevertMerge(ToolStripsw)
-        ToolStripManager.RevertMerge(ToolStripct)
+    Private Sub mnumodeac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnumodeac.Click
+        ToolStripManager.RevertMerge(ToolStripsw, ts)
+        ToolStripManager.RevertMerge(ToolStripct, ts)
         My.Settings.mode = "alarmclock"
         Dim mdi As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
         CheckMenuItem(mnumode, mdi)
@@ -145,9 +145,9 @@ Partial Public Class ctimermain
         ToolStripManager.Merge(ts, ToolStripac)
     End Sub
 
-    Private Sub mnumodesw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ToolStripManager.RevertMerge(ToolStripac)
-        ToolStripManager.RevertMerge(ToolStripct)
+    Private Sub mnumodesw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnumodesw.Click
+        ToolStripManager.RevertMerge(ToolStripac, ts)
+        ToolStripManager.RevertMerge(ToolStripct, ts)
         My.Settings.mode = "stopwatch"
         Dim mdi As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
         CheckMenuItem(mnumode, mdi)
@@ -164,7 +164,7 @@ Partial Public Class ctimermain
         ToolStripManager.Merge(ts, ToolStripsw)
     End Sub
 
-    Private Sub mnumode_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub mnumode_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnumode.DropDownItemClicked
         sbmode.Text = "Mode: " & e.ClickedItem.Text
         ' mode gets the menu's display text, while My.Settings.mode holds the fixed keys
         ' "countdown", "alarmclock" and "stopwatch".
@@ -172,7 +172,7 @@ Partial Public Class ctimermain
     End Sub
 
 
-    Private Sub mnuabout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuabout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuabout.Click
         TopMost = False
         visualization.TopMost = False
         AboutBox.ShowDialog(Me)
@@ -184,16 +184,16 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub mnuhelpcontents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuhelpcontents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuhelpcontents.Click
         ' The help file must sit next to the executable.
         Help.ShowHelp(Me, System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\ct.chm")
     End Sub
 
-    Private Sub mnuupdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuupdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuupdate.Click
         Web_update.Main(False)
     End Sub
 
-    Private Sub mnudonate_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnudonate_Click(sender As System.Object, e As System.EventArgs) Handles mnudonate.Click
         Try
             System.Diagnostics.Process.Start("http://www.vendor.example/thanks.php?name=Cool Timer")
         Catch ex As Exception
@@ -201,42 +201,42 @@ Partial Public Class ctimermain
         End Try
     End Sub
 
-    Private Sub mnufeedback_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnufeedback_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnufeedback.Click
         Try
             System.Diagnostics.Process.Start("mailto:technicalsupport@vendor.example?subject=Cool Timer Feedback")
         Catch ex As Exception
             MsgBox("Could not open your email program. To send feedback, please send an email to technicalsupport@vendor.example.", MsgBoxStyle.Exclamation, "Error")
         End Try
     End Sub
-    Private Sub mnusharefb_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnusharefb_Click(sender As System.Object, e As System.EventArgs) Handles mnusharefb.Click
         Try
             System.Diagnostics.Process.Start("http://www.vendor.example/share/fb")
         Catch ex As Exception
             MsgBox("Could not open your Web browser. To visit the site please go to ""http://www.vendor.example/share/fb""", MsgBoxStyle.Exclamation, "Error")
         End Try
     End Sub
-    Private Sub mnusharetwitter_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnusharetwitter_Click(sender As System.Object, e As System.EventArgs) Handles mnusharetwitter.Click
         Try
             System.Diagnostics.Process.Start("http://www.vendor.example/share/twitter")
         Catch ex As Exception
             MsgBox("Could not open your Web browser. To visit the site please go to ""http://www.vendor.example/share/twitter""", MsgBoxStyle.Exclamation, "Error")
         End Try
     End Sub
-    Private Sub mnusharepint_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnusharepint_Click(sender As System.Object, e As System.EventArgs) Handles mnusharepint.Click
         Try
             System.Diagnostics.Process.Start("http://www.vendor.example/share/pin")
         Catch ex As Exception
             MsgBox("Could not open your Web browser. To visit the site please go to ""http://www.vendor.example/share/pin""", MsgBoxStyle.Exclamation, "Error")
         End Try
     End Sub
-    Private Sub mnusharegplus_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnusharegplus_Click(sender As System.Object, e As System.EventArgs) Handles mnusharegplus.Click
         Try
             System.Diagnostics.Process.Start("http://www.vendor.example/share/gplus")
         Catch ex As Exception
             MsgBox("Could not open your Web browser. To visit the site please go to ""http://www.vendor.example/share/gplus""", MsgBoxStyle.Exclamation, "Error")
         End Try
     End Sub
-    Private Sub mnushareemail_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnushareemail_Click(sender As System.Object, e As System.EventArgs) Handles mnushareemail.Click
         Try
             ' The subject and body are percent-encoded because mailto requires it. %20 is a space
             ' and %0D%0A a line break.
@@ -246,7 +246,7 @@ Partial Public Class ctimermain
         End Try
     End Sub
 
-    Private Sub mnufs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnufs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnufs.Click
         ' Checked is read as the state being switched to.
         If mnufs.Checked Then
             updatefs()
@@ -258,7 +258,7 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub tsbpref_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbpref_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbpref.DropDownOpening
         ' A preset can only be added for a non-zero time. Countdown-only items are hidden in the
         ' other modes.
         If ctudhour.Value > 0 Or ctudmin.Value > 0 Or ctudsec.Value > 0 Then
@@ -303,7 +303,7 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub mnuaddpreset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuaddpreset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuaddpreset.Click
         Dim stime As String = ctudhour.Controls(1).Text & ":" & ctudmin.Controls(1).Text & ":" & ctudsec.Controls(1).Text
         addpresets(stime, True)
     End Sub
@@ -326,7 +326,7 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub mnubgimg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnubgimg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnubgimg.Click
         ' The flag is set before the dialog opens so the dialog can tell it was opened from the
         ' menu.
         images.frommenu = True
@@ -533,7 +533,7 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub ctimermain_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ctimermain_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If mag.Visible Then
             mag.Close()
         End If
@@ -607,7 +607,7 @@ Partial Public Class ctimermain
         bgw.Dispose()
     End Sub
 
-    Private Sub mnulabel_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnulabel_Click(sender As System.Object, e As System.EventArgs) Handles mnulabel.Click
         TopMost = False
         visualization.TopMost = False
         Dim st As String = InputBox("Enter text for the label below.", "Label this timer...", "")
@@ -678,11 +678,11 @@ Partial Public Class ctimermain
         Me.Text = DirectCast(sender, System.Windows.Forms.ToolStripMenuItem).Text
     End Sub
 
-    Private Sub cdtimer_TimesOut(sender As Object, e As EventArgs)
+    Private Sub cdtimer_TimesOut(sender As Object, e As EventArgs) Handles cdtimer.TimesOut
         timercbt.UpdateUI(CInt(cdtimer.Hours), cdtimer.Minutes, cdtimer.Seconds, True)
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem2.Click
         TopMost = False
         visualization.TopMost = False
         ctddlg.lblmsg.Text = "We're sorry. That feature is not available in the free version of the program. To take advantage of this and many more awesome features, please check out Cool Timer Deluxe."
@@ -699,7 +699,7 @@ Partial Public Class ctimermain
         Help.ShowHelp(Me, System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\ctc.chm")
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs) Handles mnuaddpresetpop.Click
         Dim stime As String = ctudhour.Controls(1).Text & ":" & ctudmin.Controls(1).Text & ":" & ctudsec.Controls(1).Text
         addpresets(stime, True)
     End Sub

@@ -50,7 +50,7 @@ Partial Public Class ctimermain
         TopMost = True
         TopMost = top
     End Sub
-    Private Sub mnuprefexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuprefexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuprefexit.Click
         traymnuexit.PerformClick()
 
     End Sub
@@ -176,7 +176,7 @@ Partial Public Class ctimermain
     End Sub
 
 
-    Private Sub ToolStripMenuItem4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem4.Click
         Try
             System.Diagnostics.Process.Start("http://www.timersoftware.example/cool_timer_deluxe.shtml")
         Catch ex As Exception

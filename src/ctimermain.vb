@@ -18,6 +18,45 @@ Partial Public Class ctimermain
     Private IsDragging As Boolean = False
     Private sw As New Stopwatch
     Private swsplit As New Stopwatch
+#Region "Global Variables"
+    Private wsoundplaying As Boolean
+    Private Const SC_MONITORPOWER As Integer = &HF170
+    Public cddone As Boolean
+    Private mwaketime As Long
+    Private thr As System.Threading.Thread
+    Private pmax As Integer
+    'alarms
+    Private cdalarmtime As DateTime
+    Private timercbt As CallBackThread
+
+    Friend WithEvents mnumodect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnufs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuvis As System.Windows.Forms.ToolStripMenuItem
+
+#End Region
+    Private wasmuted As Boolean
+    Private pvolume As Single
+    ' The visualization window reads the ring's angles.
+    Public newinc, inc, startangle As Single
+    ' The marquee shows the ringing alarm's text and colour.
+    Public marqclr As Color
+    Public marqtext As String
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")> _
+    Private Shared Function GetDC(ByVal hwnd As System.IntPtr) As System.IntPtr
+    End Function
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")> _
+    Private Shared Function ReleaseDC(ByVal hwnd As System.IntPtr, ByVal hdc As System.IntPtr) As Integer
+    End Function
+
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")> _
+    Private Shared Function GetPixel(ByVal hdc As System.IntPtr, ByVal nXPos As Integer, ByVal nYPos As Integer) As UInteger
+    End Function
+
+    Private Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As IntPtr
+    Private Declare Function CreateWaitableTimer Lib "kernel32" (ByVal lpTimerAttributes As IntPtr, ByVal bManualReset As Boolean, ByVal lpTimerName As String) As SafeHandles.SafeWaitHandle
+    Private Declare Function SetWaitableTimer Lib "kernel32" (ByVal hTimer As SafeHandles.SafeWaitHandle, ByRef pDueTime As Long, ByVal lPeriod As Integer, ByVal pfnCompletionRoutine As IntPtr, ByVal lpArgToCompletionRoutine As IntPtr, ByVal fResume As Boolean) As Boolean
 
     Public Sub New()
         InitializeComponent()
@@ -432,9 +471,9 @@ Partial Public Class ctimermain
             End If
             If Not IsNothing(My.Settings.countdowntasks) Then
                 Dim ctts As tasklist = My.Settings.countdowntasks
-                If Not IsNothing(ctts.f) Then
-                    If ctts.f.Count > 0 Then
-                        For Each cdt As cdtask In ctts.f
+                If Not IsNothing(ctts.a) Then
+                    If ctts.a.Count > 0 Then
+                        For Each cdt As cdtask In ctts.a
                             Try
                                 Process.Start(cdt.location)
                             Catch taske As Exception

@@ -27,7 +27,7 @@ Partial Public Class ctimermain
 
     Private Delegate Sub ttickdelegate()
 
-    Private Sub mnubttns_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnubttns_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs) Handles mnubttns.DropDownOpening
 
         ' Only checks the saved style here; unchecking the other items is done in
         ' DropDownItemClicked.
@@ -39,7 +39,7 @@ Partial Public Class ctimermain
 
     End Sub
 
-    Private Sub mnubttns_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs)
+    Private Sub mnubttns_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles mnubttns.DropDownItemClicked
 
         ' Every drop-down item must be a ToolStripMenuItem whose Tag converts to Integer, or the
         ' cast throws.
@@ -60,7 +60,7 @@ Partial Public Class ctimermain
 
     End Sub
 
-    Private Sub VisitSolriNorcomToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VisitSolriNorcomToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisitSolriNorcomToolStripMenuItem.Click
 
         Try
             Process.Start("http://www.solrinor.com")
@@ -85,7 +85,7 @@ Partial Public Class ctimermain
     ''' Volume rises by 1 per tick and stops at 75, so a fade takes 75 ticks; b goes back to 0 so
     ''' the next fade starts from silence.
     ''' </summary>
-    Private Sub tmrfadein_Elapsed(ByVal sender As System.Object, ByVal e As ElapsedEventArgs)
+    Private Sub tmrfadein_Elapsed(ByVal sender As System.Object, ByVal e As ElapsedEventArgs) Handles tmrfadein.Elapsed
         b += 1
         mplayer.settings.volume = b
         If b = 75 Then
@@ -94,7 +94,7 @@ Partial Public Class ctimermain
         End If
     End Sub
 
-    Private Sub tmrcountup_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmrcountup_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrcountup.Tick
 
         ' Seconds carry into minutes before minutes are checked, so 59:59 becomes 1:00:00 in a
         ' single tick. Hours never wrap.
@@ -114,7 +114,7 @@ Partial Public Class ctimermain
 
     End Sub
 
-    Private Sub mnupresetshortcut_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnupresetshortcut_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnupresetshortcut.Click
 
         ' A zero time would make a preset shortcut that sets nothing.
         If ctudhour.Value = 0 And ctudmin.Value = 0 And ctudsec.Value = 0 Then

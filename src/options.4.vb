@@ -9,14 +9,6 @@ Imports System.Windows.Forms
 Partial Public Class options
     Inherits System.Windows.Forms.Form
 
-    'we muted it
-    Const WM_APPCOMMAND As Integer = &H319
-
-    Public Declare Function SendMessageW Lib "user32.dll" ( _
-    ByVal hWnd As System.IntPtr, ByVal Msg As Integer, _
-    ByVal wParam As System.IntPtr, ByVal lParam As System.IntPtr) _
-    As System.IntPtr
-
     ''' <summary>
     ''' The free edition allows one task, so any existing item blocks adding another.
     ''' </summary>
@@ -208,5 +200,41 @@ Partial Public Class options
             Dim c As String = Path.GetFileName(plfname)
             MessageBox.Show("""" & c & """" & " will be used as the alarm. Click the play button to test it.", "File Selected")
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Click fires after the box is ticked, so this shows ctddlg and then clears the tick. Setting
+    ''' Checked from code does not raise Click, so this does not loop.
+    ''' </summary>
+    Private Sub chkpreventhib_Click(sender As Object, e As EventArgs) Handles chkpreventhib.Click
+        ctddlg.ShowDialog()
+        chkpreventhib.Checked = False
+    End Sub
+
+    Private Sub chkstartwin_Click(sender As Object, e As EventArgs) Handles chkstartwin.Click
+        ctddlg.ShowDialog()
+        chkstartwin.Checked = False
+    End Sub
+
+    Private Sub chkshowmarquee_Click(sender As Object, e As EventArgs) Handles chkshowmarquee.Click
+        ctddlg.ShowDialog()
+        chkshowmarquee.Checked = False
+    End Sub
+
+    Private Sub chkautoadjvol_CheckedChanged(sender As Object, e As EventArgs) Handles chkautoadjvol.CheckedChanged
+
+    End Sub
+
+    Private Sub chkautoadjvol_Click(sender As Object, e As EventArgs) Handles chkautoadjvol.Click
+        ctddlg.ShowDialog()
+        chkautoadjvol.Checked = False
+    End Sub
+
+    Private Sub rbshowimg_CheckedChanged(sender As Object, e As EventArgs) Handles rbshowimg.CheckedChanged
+
+    End Sub
+
+    Private Sub rbhideimg_CheckedChanged(sender As Object, e As EventArgs) Handles rbhideimg.CheckedChanged
+
     End Sub
 End Class

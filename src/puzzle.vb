@@ -191,7 +191,7 @@ Public Class puzzle
 
     ' Otherwise ControlBox stays off from the designer, and the unlocked close button is the only
     ' way out.
-    If Me.Owner Is m_createalarm Then
+    If Me.Owner Is My.Forms.m_createalarm Then
       Me.ControlBox = True
       Me.lblxbttn.Location = New Point(Me.ClientSize.Width - Me.lblxbttn.Width, 0)
       Me.lblxbttn.Visible = True
@@ -297,6 +297,8 @@ Public Class puzzle
 
     'check to see if table completed correctly
 
+    ' The solved check runs only once all six grid cells are filled.
+    If table.Controls.Count <> 6 Then Exit Sub
     With Me.table
       ' Solved only when all six pieces are in the grid and each name sits at its home cell.
       If .Controls.Count = 6 AndAlso .GetCellPosition(.Controls.Item("Image0")) = New TableLayoutPanelCellPosition(0, 0) And .GetCellPosition(.Controls.Item("Image1")) = New TableLayoutPanelCellPosition(0, 1) And .GetCellPosition(.Controls.Item("Image2")) = New TableLayoutPanelCellPosition(0, 2) And .GetCellPosition(.Controls.Item("Image3")) = New TableLayoutPanelCellPosition(1, 0) And .GetCellPosition(.Controls.Item("Image4")) = New TableLayoutPanelCellPosition(1, 1) And .GetCellPosition(.Controls.Item("Image5")) = New TableLayoutPanelCellPosition(1, 2) Then
@@ -326,6 +328,7 @@ Public Class puzzle
         hpnl2.Left = tblpieces.Right
 
         Timer1.Start()
+        Timer2.Start()
 
       End If
     End With
@@ -387,7 +390,7 @@ Public Class puzzle
       Me.Timer2.Dispose()
     End If
   End Sub
-  Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+  Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
     Try
       System.Diagnostics.Process.Start("http://www.visualpharm.com")
     Catch ex As Exception

@@ -8,7 +8,7 @@ Class Program
 
     Public Sub New()
         MyBase.EnableVisualStyles = True
-        MyBase.MainForm = New cooltimer.ctimermain 'The form for display
+        MyBase.MainForm = My.Forms.ctimermain 'The form for display: the default instance the other forms use
         MyBase.IsSingleInstance = True 'The next invocation will trigger OnStartupNextInstance
     End Sub
 

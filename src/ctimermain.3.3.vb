@@ -505,15 +505,11 @@ Partial Public Class ctimermain
         Else
             mnuaddpresetpop.Enabled = False
         End If
-        ' Adding the three fixed items to a temporary strip takes them out of mnupresetpop, so
-        ' Clear drops only preset entries. They are re-added before cmspm is disposed, so they are
-        ' not disposed with it.
-        Dim cmspm As New ContextMenuStrip
-        cmspm.Items.AddRange(New ToolStripItem() {presetpopheader, mnuaddpresetpop, presetpopsep})
+        ' Clear drops the items without disposing them, so the three fixed items are put back
+        ' before the preset entries.
         mnupresetpop.Items.Clear()
 
         mnupresetpop.Items.AddRange(New ToolStripItem() {presetpopheader, mnuaddpresetpop, presetpopsep})
-        cmspm.Dispose()
         If mnupresets.DropDownItems.Count > 0 Then
             Dim mpo As ToolStripMenuItem
             For Each mpo In mnupresets.DropDownItems

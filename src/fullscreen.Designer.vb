@@ -36,6 +36,7 @@ Partial Class fullscreen
         '
         'bttnexit
         '
+        Me.bttnexit.BackColor = System.Drawing.SystemColors.Control
         Me.bttnexit.Location = New System.Drawing.Point(129, 3)
         Me.bttnexit.Name = "bttnexit"
         Me.bttnexit.Size = New System.Drawing.Size(121, 31)
@@ -78,6 +79,7 @@ Partial Class fullscreen
         '
         'Button1
         '
+        Me.Button1.BackColor = System.Drawing.SystemColors.Control
         Me.Button1.Location = New System.Drawing.Point(3, 3)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(120, 30)

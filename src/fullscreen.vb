@@ -175,7 +175,7 @@ Public Class fullscreen
             With lbldigits.CreateGraphics()
                 Select Case My.Settings.mode
                     Case "stopwatch"
-                        digitsSizeF = .MeasureString("00:00:00.00", lbldigits.Font)
+                        digitsSizeF = .MeasureString("00:00:00.000", lbldigits.Font)
                     Case "countdown"
                         digitsSizeF = .MeasureString("00:00:00", lbldigits.Font)
                     Case "alarmclock"
@@ -236,9 +236,9 @@ Public Class fullscreen
     End Sub
 
     ''' <summary>
-    ''' The exit button gets the same treatment so these keys still work while it has focus.
+    ''' Both buttons get the same treatment so these keys still work while one has focus.
     ''' </summary>
-    Private Sub Button1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles bttnexit.PreviewKeyDown
+    Private Sub Button1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles bttnexit.PreviewKeyDown, Button1.PreviewKeyDown
         Select Case e.KeyCode
             Case Keys.Enter, Keys.Space, Keys.Up, Keys.Down, Keys.Left, Keys.Right
                 e.IsInputKey = True

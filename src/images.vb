@@ -5,7 +5,12 @@ Public Class images
     Public frommenu As Boolean
     Dim pnl As Panel
     Dim oidx As Integer
+    ''' <summary>
+    ''' Cancel puts back the picture shown on opening. It is done here, before Dispose: Mono closes
+    ''' the dialog as soon as the Cancel button sets DialogResult, before the button's Click runs.
+    ''' </summary>
     Private Sub images_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult = Windows.Forms.DialogResult.Cancel Then pnl.BackgroundImage = Panel1.Controls(oidx).BackgroundImage
         Dispose()
     End Sub
 
@@ -136,11 +141,20 @@ Public Class images
         Dim h As Integer = ctimermain.Height
         Dim img As New Bitmap(w, h)
         ctimermain.DrawToBitmap(img, New Rectangle(0, 0, w, h))
+        drawchildren(ctimermain, img)
         picprev.pb.Image = img
     End Sub
 
-    Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
-        pnl.BackgroundImage = Panel1.Controls(oidx).BackgroundImage
+    ' Mono's DrawToBitmap paints a control without its children, so they are painted over it,
+    ' back to front, each where it sits in the window.
+    Private Sub drawchildren(ByVal c As Control, ByVal img As Bitmap)
+        For i As Integer = c.Controls.Count - 1 To 0 Step -1
+            Dim ch As Control = c.Controls(i)
+            If ch.Visible Then
+                ch.DrawToBitmap(img, New Rectangle(ch.PointToScreen(Point.Empty) - New Size(ctimermain.Location), ch.Size))
+                drawchildren(ch, img)
+            End If
+        Next
     End Sub
 
 End Class

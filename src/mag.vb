@@ -12,6 +12,15 @@ Public Class mag
         End Get
     End Property
 
+    ''' <summary>
+    ''' Mono's X11 driver gives a shown window the focus all the same: it goes straight back to the
+    ''' control that had it (message 7 is WM_SETFOCUS, whose WParam is the window that lost it).
+    ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        Dim c As Control = If(m.Msg = &H7, Control.FromHandle(m.WParam), Nothing)
+        If c IsNot Nothing Then c.Focus() Else MyBase.WndProc(m)
+    End Sub
+
     ' The view follows the screen only while it is shown.
     Private Sub mag_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.VisibleChanged
         tmrmag.Enabled = Visible

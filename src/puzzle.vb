@@ -73,7 +73,8 @@ Public Class puzzle
       ' pbMouseUp relies on every tray cell holding such a Panel.
       pbxBritePanel.Controls.Add(pbx)
       pbxBritePanel.Location = New Point(0, 0)
-      Me.tblpieces.Controls.Add(pbxBritePanel)
+      ' Given its cell explicitly: Mono's GetControlFromPosition finds only controls placed at a cell.
+      Me.tblpieces.Controls.Add(pbxBritePanel, i - 1, 0)
       list.RemoveAt(index)
     Next
     list = Nothing
@@ -154,8 +155,9 @@ Public Class puzzle
     rndmize()
   End Sub
   Private Sub puzzle_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-    puzzback.Close()
-    puzzback.Dispose()
+    ' The backdrop is still in its Load, which shows this puzzle: its DialogResult ends it once Load
+    ' returns (Mono ignores a Close there and throws from ShowDialog for a form disposed there).
+    puzzback.DialogResult = DialogResult.Cancel
     Dispose()
   End Sub
   Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -20,7 +20,7 @@ Public Class settingstests
         Assert.Equal("url", restarted.countdowntasks.a(0).type)
         Assert.Equal("0:5:0", restarted.timepresets(0))
         ' not assigned in this run
-        Assert.Equal(Color.FromArgb(151, 89, 219).ToArgb, restarted.bgcolor.ToArgb)
+        Assert.Equal(Color.MediumPurple.ToArgb, restarted.bgcolor.ToArgb)
         Assert.Equal("TIME'S UP!", restarted.marqueemsg)
         Assert.Equal("beepalarm", restarted.asound)
         Assert.Equal(New TimeSpan(0, 1, 0), restarted.wtime.TimeOfDay)

@@ -461,7 +461,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("151, 89, 219")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("MediumPurple")>  _
         Public Property bgcolor() As Global.System.Drawing.Color
             Get
                 Return CType(Me("bgcolor"),Global.System.Drawing.Color)

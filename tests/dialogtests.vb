@@ -1,0 +1,278 @@
+Imports System.Reflection
+
+''' <summary>
+''' The alarm dialogs, the playlist maker, the puzzle and the number boxes, driven from their
+''' places in the main window as a user drives them.
+''' </summary>
+Public Class dialogtests
+
+    Private ReadOnly settings As Global.cooltimer.My.MySettings = Global.cooltimer.My.MySettings.Default
+
+    Private ReadOnly Property main As ctimermain
+        Get
+            Return Global.cooltimer.My.MyProject.Forms.ctimermain
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub NewAlarmIsSavedWithItsDaysAndSound()
+        Dim before As alist = settings.acalarms
+        settings.acalarms = Nothing
+        Try
+            Dim said = drive(Sub() main.tsbcreatealarm.PerformClick(),
+                             Sub(f As createalarm)
+                                 f.txtname.Text = "weekend"
+                                 f.cmboqs.SelectedIndex = 2
+                                 f.comboacsounds.SelectedItem = f.comboacsounds.Items.Cast(Of soundlist).First(Function(s) s.Name = "Rooster")
+                                 f.Button1.PerformClick()
+                             End Sub)
+
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
+            Dim names() As String = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.AbbreviatedDayNames
+            Dim a As ctalarm = New Global.cooltimer.My.MySettings().acalarms.alarms.Single
+            Assert.Equal("weekend", a.name)
+            Assert.Equal({names(0), names(6)}, a.days)
+            Assert.Equal("rooster", a.asound)
+            Assert.False(a.soundfromfile)
+        Finally
+            settings.acalarms = before
+            settings.Save()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PlaylistMadeForAnAlarmListsItsFilesAndBecomesItsSound()
+        Dim folder As String = settings.lastmediafolder
+        Dim dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, IO.Path.GetRandomFileName)).FullName
+        Dim files() As String = {"a.wav", "b.wav", "c.wav"}.Select(Function(n) IO.Path.Combine(dir, n)).ToArray
+        Dim wpl As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyMusic), "Playlists", "dialogtests.wpl")
+        Dim sound As String = Nothing
+        Try
+            Dim said = drive(Sub() main.tsbcreatealarm.PerformClick(),
+                             Sub(f As createalarm)
+                                 f.bttncrpl.PerformClick()
+                                 sound = f.comboacsounds.Text & " " & f.comboacsounds.SelectedValue.ToString
+                                 f.Button2.PerformClick()
+                             End Sub,
+                             Sub(p As crplaylist)
+                                 p.txtname.Text = "dialogtests"
+                                 For Each fl As String In files
+                                     p.ListView1.Items.Add(fl)
+                                 Next
+                                 p.ListView1.Items(1).Selected = True
+                                 p.tsdel.PerformClick()
+                                 p.bttnsav.PerformClick()
+                             End Sub,
+                             Sub(confirm As Form) press(confirm, "Yes"))
+
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
+            Dim listed = XDocument.Load(wpl)...<media>.Select(Function(m) m.@src)
+            Assert.Equal({files(0), files(2)}, listed)
+            Assert.Equal("<File> " & Environment.GetFolderPath(Environment.SpecialFolder.MyMusic) & "\Playlists\dialogtests.wpl", sound)
+        Finally
+            IO.File.Delete(wpl)
+            IO.Directory.Delete(dir, True)
+            settings.lastmediafolder = folder
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CloneAddsACopyOnlyUpToTheFreeEditionsTwoAlarms()
+        Dim before As alist = settings.acalarms
+        settings.acalarms = New alist With {.alarms = New List(Of ctalarm) From {
+            New ctalarm With {.name = "work", .enabled = True, .time = New Date(2024, 1, 1, 6, 30, 0), .days = {"Mon", "Tue"}, .asound = "birds", .snoozedur = 5, .snoozerep = 3, .marqueecolor = "Red"}}}
+        Try
+            Dim said = drive(Sub() main.tsbmanagealarms.PerformClick(),
+                             Sub(m As managealarms)
+                                 m.lvalarms.Items(0).Selected = True
+                                 m.ToolStripButton5.PerformClick()
+                                 m.lvalarms.Items(0).Selected = True
+                                 m.ToolStripButton5.PerformClick()
+                                 m.ToolStripButton4.PerformClick()
+                             End Sub,
+                             Sub(f As createalarm)
+                                 f.txtname.Text = "copy"
+                                 f.Button1.PerformClick()
+                             End Sub,
+                             Sub(limit As ctddlg) limit.Cancel_Button.PerformClick())
+
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
+            Assert.Contains(said, Function(s) s.Contains("only allows setting 2 alarms"))
+            Dim saved As List(Of ctalarm) = New Global.cooltimer.My.MySettings().acalarms.alarms
+            Assert.Equal({"work", "copy"}, saved.Select(Function(a) a.name))
+            Assert.Equal({"Mon", "Tue"}, saved(1).days)
+            Assert.Equal("birds", saved(1).asound)
+        Finally
+            settings.acalarms = before
+            settings.Save()
+            Global.cooltimer.My.MyProject.Forms.managealarms = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheAlarmOnlyWhenConfirmed()
+        Dim before As alist = settings.acalarms
+        settings.acalarms = New alist With {.alarms = New List(Of ctalarm) From {
+            New ctalarm With {.name = "keep", .days = {"Mon"}}, New ctalarm With {.name = "drop", .days = {"Sun"}}}}
+        Dim afterno As Integer
+        Try
+            Dim said = drive(Sub() main.tsbmanagealarms.PerformClick(),
+                             Sub(m As managealarms)
+                                 m.lvalarms.Items(1).Selected = True
+                                 m.ToolStripButton3.PerformClick()
+                                 afterno = m.lvalarms.Items.Count
+                                 m.ToolStripButton3.PerformClick()
+                                 m.ToolStripButton4.PerformClick()
+                             End Sub,
+                             Sub(confirm As Form) press(confirm, "No"),
+                             Sub(confirm As Form) press(confirm, "Yes"))
+
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
+            Assert.Equal(2, afterno)
+            Assert.Equal({"keep"}, New Global.cooltimer.My.MySettings().acalarms.alarms.Select(Function(a) a.name))
+        Finally
+            settings.acalarms = before
+            settings.Save()
+            Global.cooltimer.My.MyProject.Forms.managealarms = Nothing
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The puzzle comes up over its backdrop as a sounding alarm shows it. Pieces are dragged onto
+    ''' a taken cell (its piece goes back to the tray), outside the grid, and into a full grid with
+    ''' two pieces swapped; the solved puzzle's button then ends the backdrop too.
+    ''' </summary>
+    <Fact>
+    Public Sub PuzzleIsSolvedOnlyWithEveryPieceAtItsHomeCell()
+        Dim solved As New List(Of Boolean)
+        Dim said = drive(Sub() Global.cooltimer.My.MyProject.Forms.puzzback.ShowDialog(main),
+                         Sub(backdrop As puzzback)
+                         End Sub,
+                         Sub(p As puzzle)
+                             drag(p, "Image1", 0, 0)
+                             drag(p, "Image0", 0, 0)
+                             drag(p, "Image2", -1, -1)
+                             solved.Add(p.bttnclose.Enabled)
+                             drag(p, "Image1", 0, 1)
+                             drag(p, "Image2", 0, 2)
+                             drag(p, "Image3", 1, 0)
+                             drag(p, "Image4", 1, 2)
+                             drag(p, "Image5", 1, 1)
+                             solved.Add(p.bttnclose.Enabled)
+                             drag(p, "Image4", 1, 1)
+                             drag(p, "Image5", 1, 2)
+                             solved.Add(p.bttnclose.Enabled)
+                             p.bttnclose.PerformClick()
+                         End Sub)
+
+        Global.cooltimer.My.MyProject.Forms.puzzback = Nothing
+        Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
+        Assert.Equal({False, False, True}, solved)
+    End Sub
+
+    <Fact>
+    Public Sub CancelPutsBackTheSavedBackgroundAfterAPreview()
+        Dim before() As Image = {main.pnlct.BackgroundImage, main.pnlac.BackgroundImage, main.pnlsw.BackgroundImage}
+        Dim saved As Image = Nothing
+        Try
+            Dim said = drive(Sub() main.mnubgimg.PerformClick(),
+                             Sub(f As images)
+                                 Dim other As Control = f.Panel1.Controls((settings.bgimg + 1) Mod f.Panel1.Controls.Count)
+                                 raise(other, "OnMouseHover", EventArgs.Empty)
+                                 raise(other, "OnMouseLeave", EventArgs.Empty)
+                                 saved = f.Panel1.Controls(settings.bgimg).BackgroundImage
+                                 f.Cancel_Button.PerformClick()
+                             End Sub)
+
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
+            Assert.Contains(saved, {main.pnlct.BackgroundImage, main.pnlac.BackgroundImage, main.pnlsw.BackgroundImage})
+        Finally
+            main.pnlct.BackgroundImage = before(0)
+            main.pnlac.BackgroundImage = before(1)
+            main.pnlsw.BackgroundImage = before(2)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TypedNumberAboveMaximumKeepsTheLastValue()
+        Using n As New nud With {.Minimum = 0, .Maximum = 59, .Value = 30}
+            Dim tb As TextBox = CType(n.Controls(1), TextBox)
+            Dim type = Sub(key As Keys, text As String)
+                           GetType(nud).GetMethod("OnTextBoxKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(n, {tb, New KeyEventArgs(key)})
+                           tb.Text = text
+                       End Sub
+            type(Keys.D7, "7")
+            type(Keys.D5, "75")
+            Assert.Equal(7D, n.Value)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Drags the piece named name with the mouse and drops it on the grid's cell col, row (-1, -1:
+    ''' outside the grid), through the puzzle's own mouse handlers.
+    ''' </summary>
+    Private Sub drag(ByVal p As puzzle, ByVal name As String, ByVal col As Integer, ByVal row As Integer)
+        Dim piece As Control = p.Controls.Find(name, True)(0)
+        raise(piece, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        Dim ws() As Integer = p.table.GetColumnWidths, hs() As Integer = p.table.GetRowHeights
+        If col < 0 Then
+            Cursor.Position = p.PointToScreen(Point.Empty)
+        Else
+            Cursor.Position = p.table.PointToScreen(New Point(ws.Take(col).Sum + ws(col) \ 2, hs.Take(row).Sum + hs(row) \ 2))
+        End If
+        raise(piece, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+    End Sub
+
+    Private Sub raise(ByVal c As Control, ByVal handler As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
+    Private Sub press(ByVal f As Form, ByVal text As String)
+        f.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control).Concat({c})).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Runs job; the modal dialogs it opens get steps in turn (each run from the message loop, so a
+    ''' step may open further dialogs); a dialog beyond the steps, or whose step threw, is closed.
+    ''' Returns each dialog's caption and label texts, and "threw ..." for a step that threw.
+    ''' </summary>
+    Private Function drive(ByVal job As Action, ByVal ParamArray steps() As Action(Of Form)) As List(Of String)
+        Dim said As New List(Of String)
+        Dim seen As New List(Of Form)
+        Dim t As New Timer With {.Interval = 150}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If f.Modal AndAlso f.Visible AndAlso Not seen.Contains(f) Then
+                                       seen.Add(f)
+                                       said.Add(f.Text & ": " & words(f))
+                                       If seen.Count > steps.Length Then
+                                           f.Close()
+                                           Continue For
+                                       End If
+                                       Dim st As Action(Of Form) = steps(seen.Count - 1)
+                                       f.BeginInvoke(Sub()
+                                                         Try
+                                                             st(f)
+                                                         Catch ex As Exception
+                                                             said.Add("threw " & ex.ToString)
+                                                             f.Close()
+                                                         End Try
+                                                     End Sub)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            job()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return said
+    End Function
+
+    Private Function words(ByVal c As Control) As String
+        Return String.Concat(c.Controls.Cast(Of Control).Select(Function(ch) If(TypeOf ch Is Label, ch.Text & " ", "") & words(ch)))
+    End Function
+
+End Class

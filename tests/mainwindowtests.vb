@@ -1,0 +1,323 @@
+Imports System.Collections.ObjectModel
+Imports System.Reflection
+
+''' <summary>
+''' The main window's jobs, done on the window the user sees (the default instance) through its
+''' buttons and menus.
+''' </summary>
+Public Class mainwindowtests
+
+    Private ReadOnly Property main As ctimermain
+        Get
+            Dim m As ctimermain = Global.cooltimer.My.MyProject.Forms.ctimermain
+            If Not m.Visible Then ui.answer(Sub() m.Show())
+            Return m
+        End Get
+    End Property
+
+    Private ReadOnly Property settings As Global.cooltimer.My.MySettings
+        Get
+            Return Global.cooltimer.My.MySettings.Default
+        End Get
+    End Property
+
+    Private Sub settime(ByVal m As ctimermain, ByVal h As Integer, ByVal mi As Integer, ByVal s As Integer)
+        m.ctudhour.Value = h
+        m.ctudmin.Value = mi
+        m.ctudsec.Value = s
+    End Sub
+
+    ''' <summary>Pumps the message loop until done holds or ms have passed.</summary>
+    Private Function waitfor(ByVal done As Func(Of Boolean), ByVal ms As Integer) As Boolean
+        Dim w As Stopwatch = Stopwatch.StartNew
+        While Not done() AndAlso w.ElapsedMilliseconds < ms
+            ui.pump(50)
+        End While
+        Return done()
+    End Function
+
+    ''' <summary>Runs job, typing text into the text box of the dialog it opens and pressing OK.</summary>
+    Private Sub answertext(ByVal job As Action, ByVal text As String)
+        Dim t As New Timer With {.Interval = 150}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                   If f.Modal AndAlso f.Visible Then
+                                       Dim box As TextBox = f.Controls.OfType(Of TextBox).First
+                                       box.Text = text
+                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            job()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LabelIsSetAndReused()
+        Dim m As ctimermain = main
+        Dim saved As Specialized.StringCollection = settings.labels
+        settings.labels = Nothing
+        Try
+            answertext(Sub() m.mnulabel.PerformClick(), "Tea")
+            Assert.Equal("Tea", m.Text)
+            Assert.Equal({"Tea"}, settings.labels.Cast(Of String))
+            answertext(Sub() m.mnulabel.PerformClick(), "")
+            Assert.Equal("Cool Timer", m.Text)
+
+            m.tsbpref.ShowDropDown()
+            m.mnulabels.ShowDropDown()
+            m.mnulabels.DropDownItems("Tea").PerformClick()
+            m.tsbpref.HideDropDown()
+            Assert.Equal("Tea", m.Text)
+        Finally
+            m.Text = "Cool Timer"
+            settings.labels = saved
+            settings.Save()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CountdownRunsDownSoundsTheAlarmAndRunsItsTasks()
+        Dim m As ctimermain = main
+        Dim saved As tasklist = settings.countdowntasks
+        settings.countdowntasks = New tasklist With {.a = New List(Of cdtask) From {New cdtask With {.name = "none", .location = "/nonexistent/task", .type = "file"}}}
+        m.mnumodect.PerformClick()
+        settime(m, 0, 0, 2)
+        m.tsbstart.PerformClick()
+        ui.pump(300)
+        Assert.Equal("Timer counting down", m.sbstatus.Text)
+        Dim said As List(Of String) = ui.answer(Sub() waitfor(Function() m.sbstatus.Text = "Alarm sounding", 5000))
+        settings.countdowntasks = saved
+        Assert.Equal("Alarm sounding", m.sbstatus.Text)
+        Assert.Equal({"Error Running Task: "}, said)
+        Assert.Equal(0D, m.ctudsec.Value)
+        Assert.False(m.tsbstart.Enabled)
+        m.tsbalarmoff.PerformClick()
+        Assert.Equal("Idle", m.sbstatus.Text)
+        Assert.True(m.tsbstart.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub CountsUpAfterTheEndWhenCountupIsOn()
+        Dim m As ctimermain = main
+        m.mnumodect.PerformClick()
+        settings.countup = True
+        Try
+            settime(m, 0, 0, 1)
+            m.tsbstart.PerformClick()
+            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
+            Assert.True(waitfor(Function() m.ctudsec.Value = 2, 3500), m.ctudsec.Value.ToString)
+            Assert.Equal(Color.Red, m.ctudsec.ForeColor)
+            m.tsbalarmoff.PerformClick()
+            ui.pump(1500)
+            Assert.Equal(0D, m.ctudsec.Value)
+            Assert.Equal(settings.digitcolor, m.ctudsec.ForeColor)
+            Assert.Equal("Idle", m.sbstatus.Text)
+        Finally
+            settings.countup = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RestartsByItselfOrOnAlarmOffWhenAutorestartIsOn()
+        Dim m As ctimermain = main
+        m.mnumodect.PerformClick()
+        settings.autorestart = True
+        settings.autorestartexpire = True
+        settings.autorestartbutton = False
+        Try
+            settime(m, 0, 0, 1)
+            m.tsbstart.PerformClick()
+            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
+            Assert.True(waitfor(Function() m.sbstatus.Text = "Timer counting down", 1500), m.sbstatus.Text)
+            Assert.True(m.tsbstart.Checked)
+            m.tsbcdreset.PerformClick()
+            Assert.Equal("Idle", m.sbstatus.Text)
+            Assert.Equal(1D, m.ctudsec.Value)
+
+            settings.autorestartexpire = False
+            settings.autorestartbutton = True
+            m.tsbstart.PerformClick()
+            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
+            ui.pump(1500)
+            Assert.Equal("Alarm sounding", m.sbstatus.Text)
+            m.tsbalarmoff.PerformClick()
+            Assert.True(m.tsbstart.Checked)
+            Assert.True(waitfor(Function() m.sbstatus.Text = "Timer counting down", 1500), m.sbstatus.Text)
+            m.tsbcdreset.PerformClick()
+        Finally
+            settings.autorestart = False
+            settings.autorestartexpire = False
+            settings.autorestartbutton = True
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PauseHoldsTheTimeAndResetPutsBackTheSetTime()
+        Dim m As ctimermain = main
+        m.mnumodect.PerformClick()
+        settime(m, 0, 1, 30)
+        m.tsbstart.PerformClick()
+        Assert.True(waitfor(Function() m.ctudsec.Value = 28, 3500), m.ctudsec.Value.ToString)
+        m.tsbpause.PerformClick()
+        Assert.Equal("Timer paused", m.sbstatus.Text)
+        Assert.True(m.tsbpause.Checked)
+        ui.pump(1500)
+        Assert.Equal(28D, m.ctudsec.Value)
+        m.tsbstart.PerformClick()
+        Assert.False(m.tsbpause.Checked)
+        Assert.True(waitfor(Function() m.ctudsec.Value = 27, 1500), m.ctudsec.Value.ToString)
+        m.tsbcdreset.PerformClick()
+        Assert.Equal("Idle", m.sbstatus.Text)
+        Assert.False(m.tsbstart.Checked)
+        ui.pump(1500)
+        Assert.Equal({0D, 1D, 30D}, {m.ctudhour.Value, m.ctudmin.Value, m.ctudsec.Value})
+    End Sub
+
+    <Fact>
+    Public Sub PresetIsAddedLoadedAndDeleted()
+        Dim m As ctimermain = main
+        Dim saved As Specialized.StringCollection = settings.timepresets
+        settings.timepresets = New Specialized.StringCollection
+        Try
+            m.mnumodect.PerformClick()
+            settime(m, 0, 2, 5)
+            m.tsbpref.ShowDropDown()
+            Assert.True(m.mnuaddpreset.Enabled)
+            Dim said As List(Of String) = ui.answer(Sub() m.mnuaddpreset.PerformClick())
+            m.tsbpref.HideDropDown()
+            Assert.Equal({"Success: "}, said)
+            Assert.Equal("0:02:05", settings.timepresets(0))
+            Dim item As ToolStripItem = m.mnupresets.DropDownItems("0:02:05")
+
+            settime(m, 0, 0, 0)
+            item.PerformClick()
+            Assert.Equal({0D, 2D, 5D}, {m.ctudhour.Value, m.ctudmin.Value, m.ctudsec.Value})
+
+            m.mnupresetpop.Show(m, New Point(10, 10))
+            Assert.Contains(m.mnuaddpresetpop, m.mnupresetpop.Items.Cast(Of ToolStripItem))
+            Assert.Equal({"Duplicate: "}, ui.answer(Sub() m.mnuaddpresetpop.PerformClick()))
+            Dim popitem As ToolStripItem = m.mnupresetpop.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "0:02:05")
+            settime(m, 0, 0, 0)
+            ' A click on a pop-up entry raises the pop-up's ItemClicked (PerformClick does not, under Mono).
+            GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m.mnupresetpop, {New ToolStripItemClickedEventArgs(popitem)})
+            m.mnupresetpop.Close()
+            Assert.Equal({0D, 2D, 5D}, {m.ctudhour.Value, m.ctudmin.Value, m.ctudsec.Value})
+
+            m.tsbpref.ShowDropDown()
+            m.mnupresets.ShowDropDown()
+            ' A right-click on an entry reaches the entry's MouseUp.
+            said = ui.answer(Sub() GetType(ToolStripItem).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)}), "Yes")
+            Assert.Equal({"Confirm Delete: "}, said)
+            Assert.False(m.mnupresets.DropDownItems.ContainsKey("0:02:05"))
+            Assert.DoesNotContain("0:02:05", settings.timepresets.Cast(Of String))
+        Finally
+            settings.timepresets = saved
+            settings.Save()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StopwatchListsSplitsAndResets()
+        Dim m As ctimermain = main
+        Dim splits As frmswsplit = Global.cooltimer.My.MyProject.Forms.frmswsplit
+        m.mnumodesw.PerformClick()
+        m.tsbswstart.PerformClick()
+        ui.pump(400)
+        Assert.Equal("Stopwatch running", m.sbstatus.Text)
+        m.tsbswpause.PerformClick()
+        ui.pump(300)
+        m.tsbswpause.PerformClick()
+        Assert.True(splits.Visible)
+        Assert.Equal(2, splits.lvsplit.Items.Count)
+        m.tsbswstart.PerformClick()
+        Assert.Equal("Stopwatch stopped", m.sbstatus.Text)
+        Assert.Equal(3, splits.lvsplit.Items.Count)
+        Assert.Equal("3", splits.lvsplit.Items(2).SubItems(1).Text)
+        Assert.NotEqual("00:00:00.000", m.lblswtime.Text)
+        Assert.True(m.tsbswreset.Enabled)
+        m.tsbswreset.PerformClick()
+        Assert.Equal("00:00:00.000", m.lblswtime.Text)
+        Assert.Equal(0, splits.lvsplit.Items.Count)
+        Assert.Equal("Idle", m.sbstatus.Text)
+        splits.Close()
+        m.mnumodect.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ModeMenusSwitchPanelsAndButtons()
+        Dim m As ctimermain = main
+        m.mnumodeac.PerformClick()
+        Assert.Equal("alarmclock", settings.mode)
+        Assert.True(m.pnlac.Visible)
+        Assert.False(m.pnlct.Visible)
+        Assert.True(m.mnumodeac.Checked)
+        Assert.False(m.mnumodect.Checked)
+        Assert.Contains(m.tsbpref, m.ToolStripac.Items.Cast(Of ToolStripItem))
+        Assert.DoesNotContain(m.tsbpref, m.ToolStripct.Items.Cast(Of ToolStripItem))
+        Assert.Equal("Mode: " & m.mnumodeac.Text, m.sbmode.Text)
+
+        m.sbswmenuitem.PerformClick()
+        Assert.Equal("stopwatch", settings.mode)
+        Assert.True(m.pnlsw.Visible)
+        Assert.Contains(m.tsbpref, m.ToolStripsw.Items.Cast(Of ToolStripItem))
+        Assert.DoesNotContain(m.tsbpref, m.ToolStripac.Items.Cast(Of ToolStripItem))
+
+        m.sbctmenuitem.PerformClick()
+        Assert.Equal("countdown", settings.mode)
+        Assert.True(m.pnlct.Visible)
+        Assert.False(m.pnlsw.Visible)
+        Assert.Contains(m.tsbpref, m.ToolStripct.Items.Cast(Of ToolStripItem))
+        Assert.Equal("Mode: " & m.mnumodect.Text, m.sbmode.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AlarmDueNowRingsAndSnoozeAndOffActOnIt()
+        Dim m As ctimermain = main
+        Dim saved As alist = settings.acalarms
+        m.mnumodect.PerformClick()
+        ' Alarms ring at second 0 of their minute.
+        Dim due As Date = Now.AddMinutes(1).AddSeconds(-Now.Second)
+        Dim al As New ctalarm With {.enabled = True, .name = "tea", .time = due, .days = {Format(due, "ddd")}, .asound = "beepalarm", .snooze = True, .snoozedur = 5, .snoozerep = 3, .repeat = False, .autovol = False}
+        settings.acalarms = New alist With {.alarms = New List(Of ctalarm) From {al}}
+        Try
+            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding (tea)", 65000), m.sbstatus.Text)
+            Assert.True(m.pnlac.Visible)
+            Assert.True(m.tsbsnooze.Enabled)
+            Assert.True(m.tsbalarmoff2.Enabled)
+
+            m.tsbsnooze.PerformClick()
+            Assert.False(m.tsbsnooze.Enabled)
+            Assert.True(waitfor(Function() m.sbstatus.Text.StartsWith("Snoozing for 4 m 5"), 1000), m.sbstatus.Text)
+
+            m.tsbalarmoff2.PerformClick()
+            Assert.Empty(settings.acalarms.alarms)
+            Assert.False(m.tsbalarmoff2.Enabled)
+            Assert.True(waitfor(Function() m.sbstatus.Text = "Idle", 1000), m.sbstatus.Text)
+        Finally
+            settings.acalarms = saved
+            m.mnumodect.PerformClick()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PresetOnTheCommandLineSetsTheTime()
+        Dim app As Object = Global.cooltimer.My.MyProject.Application
+        Dim cmd As PropertyInfo = GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance)
+        cmd.SetValue(app, New ReadOnlyCollection(Of String)({"/preset=0:0:5"}))
+        Dim f As New ctimermain
+        Try
+            ui.answer(Sub() f.Show())
+            Assert.Equal({0D, 0D, 5D}, {f.ctudhour.Value, f.ctudmin.Value, f.ctudsec.Value})
+        Finally
+            cmd.SetValue(app, Nothing)
+            f.tmralarmclock2.Dispose()
+            f.Dispose()
+        End Try
+    End Sub
+
+End Class

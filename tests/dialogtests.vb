@@ -1,18 +1,8 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The alarm dialogs, the playlist maker, the puzzle and the number boxes, driven from their
 ''' places in the main window as a user drives them.
 ''' </summary>
 Public Class dialogtests
-
-    Private ReadOnly settings As Global.cooltimer.My.MySettings = Global.cooltimer.My.MySettings.Default
-
-    Private ReadOnly Property main As ctimermain
-        Get
-            Return Global.cooltimer.My.MyProject.Forms.ctimermain
-        End Get
-    End Property
 
     <Fact>
     Public Sub NewAlarmIsSavedWithItsDaysAndSound()
@@ -105,7 +95,7 @@ Public Class dialogtests
         Finally
             settings.acalarms = before
             settings.Save()
-            Global.cooltimer.My.MyProject.Forms.managealarms = Nothing
+            forms.managealarms = Nothing
         End Try
     End Sub
 
@@ -133,7 +123,7 @@ Public Class dialogtests
         Finally
             settings.acalarms = before
             settings.Save()
-            Global.cooltimer.My.MyProject.Forms.managealarms = Nothing
+            forms.managealarms = Nothing
         End Try
     End Sub
 
@@ -145,7 +135,7 @@ Public Class dialogtests
     <Fact>
     Public Sub PuzzleIsSolvedOnlyWithEveryPieceAtItsHomeCell()
         Dim solved As New List(Of Boolean)
-        Dim said = drive(Sub() Global.cooltimer.My.MyProject.Forms.puzzback.ShowDialog(main),
+        Dim said = drive(Sub() forms.puzzback.ShowDialog(main),
                          Sub(backdrop As puzzback)
                          End Sub,
                          Sub(p As puzzle)
@@ -165,7 +155,7 @@ Public Class dialogtests
                              p.bttnclose.PerformClick()
                          End Sub)
 
-        Global.cooltimer.My.MyProject.Forms.puzzback = Nothing
+        forms.puzzback = Nothing
         Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
         Assert.Equal({False, False, True}, solved)
     End Sub
@@ -198,7 +188,7 @@ Public Class dialogtests
         Using n As New nud With {.Minimum = 0, .Maximum = 59, .Value = 30}
             Dim tb As TextBox = CType(n.Controls(1), TextBox)
             Dim type = Sub(key As Keys, text As String)
-                           GetType(nud).GetMethod("OnTextBoxKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(n, {tb, New KeyEventArgs(key)})
+                           raise(n, "OnTextBoxKeyDown", tb, New KeyEventArgs(key))
                            tb.Text = text
                        End Sub
             type(Keys.D7, "7")
@@ -222,57 +212,5 @@ Public Class dialogtests
         End If
         raise(piece, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
     End Sub
-
-    Private Sub raise(ByVal c As Control, ByVal handler As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
-    End Sub
-
-    Private Sub press(ByVal f As Form, ByVal text As String)
-        f.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control).Concat({c})).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
-    End Sub
-
-    ''' <summary>
-    ''' Runs job; the modal dialogs it opens get steps in turn (each run from the message loop, so a
-    ''' step may open further dialogs); a dialog beyond the steps, or whose step threw, is closed.
-    ''' Returns each dialog's caption and label texts, and "threw ..." for a step that threw.
-    ''' </summary>
-    Private Function drive(ByVal job As Action, ByVal ParamArray steps() As Action(Of Form)) As List(Of String)
-        Dim said As New List(Of String)
-        Dim seen As New List(Of Form)
-        Dim t As New Timer With {.Interval = 150}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                   If f.Modal AndAlso f.Visible AndAlso Not seen.Contains(f) Then
-                                       seen.Add(f)
-                                       said.Add(f.Text & ": " & words(f))
-                                       If seen.Count > steps.Length Then
-                                           f.Close()
-                                           Continue For
-                                       End If
-                                       Dim st As Action(Of Form) = steps(seen.Count - 1)
-                                       f.BeginInvoke(Sub()
-                                                         Try
-                                                             st(f)
-                                                         Catch ex As Exception
-                                                             said.Add("threw " & ex.ToString)
-                                                             f.Close()
-                                                         End Try
-                                                     End Sub)
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            job()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
-        Return said
-    End Function
-
-    Private Function words(ByVal c As Control) As String
-        Return String.Concat(c.Controls.Cast(Of Control).Select(Function(ch) If(TypeOf ch Is Label, ch.Text & " ", "") & words(ch)))
-    End Function
 
 End Class

@@ -2,8 +2,6 @@ Imports System.IO
 Imports System.Net
 Imports System.Reflection
 Imports System.Threading
-Imports app = cooltimer.My.MyProject
-Imports settings = cooltimer.My.MySettings
 
 ''' <summary>
 ''' Issue 9, jobs 1-6: the visualization window, full screen, the window background image, the
@@ -14,8 +12,7 @@ Public Class lookjobtests
 
     ''' <summary>The main window, shown (its hints at start answered), in countdown mode, idle.</summary>
     Private Shared Function main() As ctimermain
-        Dim m As ctimermain = app.Forms.ctimermain
-        If Not m.Visible Then answer(Sub() m.Show())
+        Dim m As ctimermain = showmain()
         m.mnumodect.PerformClick()
         If m.tsbstart.Checked Then m.tsbcdreset.PerformClick()
         pump(200)
@@ -27,36 +24,12 @@ Public Class lookjobtests
     ''' settings) and starts it again: a new main window and visualization window are shown.
     ''' </summary>
     Private Shared Sub restart(ByVal atstart As Action(Of Form))
-        Dim minexit As Boolean = settings.Default.minexit
-        settings.Default.minexit = False
-        answer(Sub() app.Forms.ctimermain.Close(), "Yes")
-        settings.Default.minexit = minexit
-        app.Forms.visualization.Dispose()
-        withdialog(Sub() app.Forms.ctimermain.Show(), atstart)
-    End Sub
-
-    ''' <summary>Raises a control's event as the message loop does, through its On... method.</summary>
-    Private Shared Sub raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-        c.GetType.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
-    End Sub
-
-    ''' <summary>Runs job; each modal dialog it opens is handed to act, which answers it.</summary>
-    Private Shared Sub withdialog(ByVal job As Action, ByVal act As Action(Of Form))
-        Dim t As New Windows.Forms.Timer With {.Interval = 150}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                   If f.Modal AndAlso f.Visible Then
-                                       t.Stop()
-                                       act(f)
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            job()
-        Finally
-            t.Dispose()
-        End Try
+        Dim minexit As Boolean = settings.minexit
+        settings.minexit = False
+        answer(Sub() forms.ctimermain.Close(), "Yes")
+        settings.minexit = minexit
+        forms.visualization.Dispose()
+        drive(Sub() forms.ctimermain.Show(), atstart)
     End Sub
 
     ''' <summary>Holds Shift down or lets it go, as Mono's X keyboard reports it to ModifierKeys.</summary>
@@ -73,19 +46,17 @@ Public Class lookjobtests
 
     <Fact>
     Public Sub VisualizationShowsTheRingOfARunningCountdownAndComesBackAtTheNextStart()
-        Dim m As ctimermain = main(), visual As Boolean = settings.Default.visual
+        Dim m As ctimermain = main(), visual As Boolean = settings.visual
         If m.mnuvis.Checked Then m.mnuvis.PerformClick()
         m.mnuvis.PerformClick()
-        Dim vis As visualization = app.Forms.visualization
+        Dim vis As visualization = forms.visualization
         Assert.True(vis.Visible)
         raise(m, "OnKeyPress", New KeyPressEventArgs("v"c))
         Assert.False(vis.Visible)
         raise(m, "OnKeyPress", New KeyPressEventArgs("V"c))
         Assert.True(vis.Visible)
 
-        m.ctudhour.Value = 0
-        m.ctudmin.Value = 0
-        m.ctudsec.Value = 5
+        settime(m, 0, 0, 5)
         m.tsbstart.PerformClick()
         Dim ring As Single = m.newinc
         pump(1500)
@@ -102,12 +73,12 @@ Public Class lookjobtests
         vis.BorderlessToolStripMenuItem.PerformClick()
 
         restart(Sub(f) f.Close())
-        Assert.True(New settings().visual)
-        Assert.True(app.Forms.visualization.Visible)
-        Assert.True(app.Forms.ctimermain.mnuvis.Checked)
-        app.Forms.ctimermain.mnuvis.PerformClick()
-        settings.Default.visual = visual
-        settings.Default.Save()
+        Assert.True(New Global.cooltimer.My.MySettings().visual)
+        Assert.True(forms.visualization.Visible)
+        Assert.True(forms.ctimermain.mnuvis.Checked)
+        forms.ctimermain.mnuvis.PerformClick()
+        settings.visual = visual
+        settings.Save()
     End Sub
 
     ''' <summary>The digits fill the full-screen window and fit in it.</summary>
@@ -120,11 +91,9 @@ Public Class lookjobtests
     <Fact>
     Public Sub FullScreenShowsBigDigitsInEveryModeItsKeysDriveTheToolbarAndExitReturns()
         Dim m As ctimermain = main()
-        m.ctudhour.Value = 0
-        m.ctudmin.Value = 0
-        m.ctudsec.Value = 7
+        settime(m, 0, 0, 7)
         m.mnufs.PerformClick()
-        Dim fs As fullscreen = app.Forms.fullscreen
+        Dim fs As fullscreen = forms.fullscreen
         big(fs)
         Assert.Equal("0:00:07", fs.lbldigits.Text)
         Dim enter As New PreviewKeyDownEventArgs(Keys.Enter)
@@ -148,7 +117,7 @@ Public Class lookjobtests
 
         m.mnumodesw.PerformClick()
         m.mnufs.PerformClick()
-        fs = app.Forms.fullscreen
+        fs = forms.fullscreen
         big(fs)
         key(fs, Keys.Enter)
         pump(300)
@@ -160,55 +129,55 @@ Public Class lookjobtests
 
         m.mnumodeac.PerformClick()
         m.mnufs.PerformClick()
-        big(app.Forms.fullscreen)
-        Assert.Equal(m.lblcurrtime.Text, app.Forms.fullscreen.lbldigits.Text)
+        big(forms.fullscreen)
+        Assert.Equal(m.lblcurrtime.Text, forms.fullscreen.lbldigits.Text)
         m.mnufs.PerformClick()
-        Assert.False(app.Forms.fullscreen.Visible)
+        Assert.False(forms.fullscreen.Visible)
         m.mnumodect.PerformClick()
     End Sub
 
     <Fact>
     Public Sub BackgroundImageIsPreviewedOnHoverAppliedAndSavedOnClick()
         Dim m As ctimermain = main()
-        Dim bgimg As Integer = settings.Default.bgimg, usebgimg As Boolean = settings.Default.usebgimg
-        settings.Default.usebgimg = False
+        Dim bgimg As Integer = settings.bgimg, usebgimg As Boolean = settings.usebgimg
+        settings.usebgimg = False
         Dim bg As Image = m.pnlct.BackgroundImage
         m.lblhr.ForeColor = Color.White
         Dim rb As RadioButton = Nothing, previewed As Boolean
-        withdialog(Sub() raise(m.pnlct, "OnDoubleClick", EventArgs.Empty),
-                   Sub(f)
-                       rb = CType(f, images).Panel1.Controls(1)
-                       raise(rb, "OnMouseHover", EventArgs.Empty)
-                       ' the preview is the window with its panel on it, not only the window's back colour
-                       Dim p As Point = m.pnlct.PointToScreen(New Point(m.pnlct.Width - 4, 4)) - New Size(m.Location)
-                       previewed = app.Forms.picprev.Visible AndAlso m.pnlct.BackgroundImage Is rb.BackgroundImage AndAlso
-                           CType(app.Forms.picprev.pb.Image, Bitmap).GetPixel(p.X, p.Y).ToArgb <> m.BackColor.ToArgb
-                       raise(rb, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
-                   End Sub)
+        drive(Sub() raise(m.pnlct, "OnDoubleClick", EventArgs.Empty),
+              Sub(f)
+                  rb = CType(f, images).Panel1.Controls(1)
+                  raise(rb, "OnMouseHover", EventArgs.Empty)
+                  ' the preview is the window with its panel on it, not only the window's back colour
+                  Dim p As Point = m.pnlct.PointToScreen(New Point(m.pnlct.Width - 4, 4)) - New Size(m.Location)
+                  previewed = forms.picprev.Visible AndAlso m.pnlct.BackgroundImage Is rb.BackgroundImage AndAlso
+                      CType(forms.picprev.pb.Image, Bitmap).GetPixel(p.X, p.Y).ToArgb <> m.BackColor.ToArgb
+                  raise(rb, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+              End Sub)
         Assert.True(previewed)
         Assert.Same(rb.BackgroundImage, m.pnlct.BackgroundImage)
         Assert.Same(rb.BackgroundImage, m.pnlsw.BackgroundImage)
-        Assert.Equal(1, New settings().bgimg)
-        Assert.True(New settings().usebgimg)
+        Assert.Equal(1, New Global.cooltimer.My.MySettings().bgimg)
+        Assert.True(New Global.cooltimer.My.MySettings().usebgimg)
         ' brightcheck: dark captions on the light picture, white ones on a dark background
         Assert.Equal(Color.Black, m.lblhr.ForeColor)
         m.pnlct.BackgroundImage = Nothing
         m.pnlct.BackColor = Color.Black
         m.brightcheck()
         Assert.Equal(Color.White, m.lblhr.ForeColor)
-        m.pnlct.BackColor = settings.Default.bgcolor
+        m.pnlct.BackColor = settings.bgcolor
         m.pnlct.BackgroundImage = bg
         m.brightcheck()
 
-        settings.Default.bgimg = bgimg
-        settings.Default.usebgimg = usebgimg
-        settings.Default.Save()
+        settings.bgimg = bgimg
+        settings.usebgimg = usebgimg
+        settings.Save()
     End Sub
 
     <Fact>
     Public Sub ShiftShowsTheMagnifierAndPicksTheDigitColourCtrlKeysAndWheelSetOpacityButtonStyleSwitches()
         Dim m As ctimermain = main()
-        Dim digitcolor As Color = settings.Default.digitcolor, bg As Image = m.pnlct.BackgroundImage, loc As Point = m.Location
+        Dim digitcolor As Color = settings.digitcolor, bg As Image = m.pnlct.BackgroundImage, loc As Point = m.Location
         m.Location = New Point(300, 200)
         m.Activate()
         Cursor.Position = New Point(5, 5)
@@ -220,55 +189,55 @@ Public Class lookjobtests
         Try
             raise(m.pnlct, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, 10, 0))
             pump(200)
-            Assert.True(app.Forms.mag.Visible)
+            Assert.True(forms.mag.Visible)
             ' the window keeps the keys, so letting Shift go closes the magnifier
             Assert.True(m.ContainsFocus)
             raise(m.pnlct, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, m.pnlct.Width - 4, 4, 0))
         Finally
             shift(False)
         End Try
-        Assert.False(app.Forms.mag.Visible)
-        Assert.Equal(Color.Red.ToArgb, settings.Default.digitcolor.ToArgb)
+        Assert.False(forms.mag.Visible)
+        Assert.Equal(Color.Red.ToArgb, settings.digitcolor.ToArgb)
         Assert.Equal(Color.Red.ToArgb, m.ctudsec.ForeColor.ToArgb)
-        settings.Default.digitcolor = digitcolor
+        settings.digitcolor = digitcolor
         For Each c As Control In {m.ctudhour, m.ctudmin, m.ctudsec, m.lblcurrtime, m.lblswtime, m.lblnext}
             c.ForeColor = digitcolor
         Next
-        m.pnlct.BackColor = settings.Default.bgcolor
+        m.pnlct.BackColor = settings.bgcolor
         m.pnlct.BackgroundImage = bg
         m.Location = loc
 
-        settings.Default.opacity = True
+        settings.opacity = True
         raise(m, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.OemMinus))
         Assert.Equal(0.95, m.Opacity, 2)
         raise(m, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Oemplus))
         Assert.Equal(1.0, m.Opacity, 2)
         raise(m, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120))
         Assert.Equal(0.95, m.Opacity, 2)
-        settings.Default.opacity = False
+        settings.opacity = False
         raise(m, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
         Assert.Equal(0.95, m.Opacity, 2)
         m.Opacity = 1
 
-        Dim style As Integer = settings.Default.buttonstyle, img As Image = m.tsbstart.Image
+        Dim style As Integer = settings.buttonstyle, img As Image = m.tsbstart.Image
         m.ToolStripct.ContextMenuStrip.Show(m.ToolStripct, Point.Empty)
         m.mnubttns.ShowDropDown()
         m.mnubttns_r.PerformClick()
-        Assert.Equal(1, settings.Default.buttonstyle)
+        Assert.Equal(1, settings.buttonstyle)
         Assert.NotSame(img, m.tsbstart.Image)
         m.ToolStripct.ContextMenuStrip.Show(m.ToolStripct, Point.Empty)
         m.mnubttns.ShowDropDown()
         m.mnubttns_s.PerformClick()
-        Assert.Equal(0, settings.Default.buttonstyle)
+        Assert.Equal(0, settings.buttonstyle)
         Assert.False(m.mnubttns_r.Checked)
-        settings.Default.buttonstyle = style
+        settings.buttonstyle = style
         m.changebuttons(style)
     End Sub
 
     <Fact>
     Public Sub HintsShowAtStartAndFromTheHelpMenuWithNextHintAndTheStartBox()
-        Dim showhints As Boolean = settings.Default.hints
-        settings.Default.hints = True
+        Dim showhints As Boolean = settings.hints
+        settings.hints = True
         Dim atstart As Boolean
         restart(Sub(f)
                     atstart = TypeOf f Is hints
@@ -277,19 +246,19 @@ Public Class lookjobtests
         Assert.True(atstart)
 
         Dim first As String = Nothing, after As String = Nothing
-        withdialog(Sub() app.Forms.ctimermain.mnuhints.PerformClick(),
-                   Sub(f)
-                       Dim h As hints = f
-                       first = h.Label1.Text
-                       h.bttnnext.PerformClick()
-                       pump(1500)
-                       after = If(h.Label1.Left = 0, h.Label1, h.Label2).Text
-                       h.chkstartup.Checked = False
-                       h.bttnclose.PerformClick()
-                   End Sub)
+        drive(Sub() forms.ctimermain.mnuhints.PerformClick(),
+              Sub(f)
+                  Dim h As hints = f
+                  first = h.Label1.Text
+                  h.bttnnext.PerformClick()
+                  pump(1500)
+                  after = If(h.Label1.Left = 0, h.Label1, h.Label2).Text
+                  h.chkstartup.Checked = False
+                  h.bttnclose.PerformClick()
+              End Sub)
         Assert.NotEqual(first, after)
-        Assert.False(settings.Default.hints)
-        settings.Default.hints = showhints
+        Assert.False(settings.hints)
+        settings.hints = showhints
     End Sub
 
     <Fact>
@@ -318,8 +287,8 @@ Public Class lookjobtests
                                  End Sub) With {.IsBackground = True}
         server.Start()
         Dim m As ctimermain = main()
-        Dim updateurl As String = settings.Default.updateurl
-        settings.Default("updateurl") = url & "version.txt"
+        Dim updateurl As String = settings.updateurl
+        settings("updateurl") = url & "version.txt"
         ' the answer comes back on the window's thread, as in the program's message loop
         Dim context As SynchronizationContext = SynchronizationContext.Current
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
@@ -329,20 +298,20 @@ Public Class lookjobtests
                                     pump(1500)
                                 End Sub))
             Dim msg As String = Nothing
-            withdialog(Sub()
-                           m.mnuupdate.PerformClick()
-                           pump(1500)
-                       End Sub, Sub(f)
-                                    msg = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
-                                    f.Close()
-                                End Sub)
+            drive(Sub()
+                      m.mnuupdate.PerformClick()
+                      pump(1500)
+                  End Sub, Sub(f)
+                               msg = messagetext(f)
+                               f.Close()
+                           End Sub)
             Assert.Contains("latest version", msg)
-            Assert.False(app.Forms.newversion.Visible)
+            Assert.False(forms.newversion.Visible)
 
             served = "99.0.0.0" & vbLf & url & "setup.exe"
             Web_update.Main(True)
             pump(1500)
-            Dim nv As newversion = app.Forms.newversion
+            Dim nv As newversion = forms.newversion
             Assert.True(nv.Visible)
             Assert.Equal(url & "setup.exe", Web_update.Downuri)
             Assert.Contains("99.0.0.0", nv.lblnversion.Text)
@@ -357,7 +326,7 @@ Public Class lookjobtests
             Assert.Equal(200000, New FileInfo(Path.Combine(Path.GetTempPath, "ctimer.exe")).Length)
         Finally
             SynchronizationContext.SetSynchronizationContext(context)
-            settings.Default("updateurl") = updateurl
+            settings("updateurl") = updateurl
             http.Stop()
             File.Delete(Path.Combine(Path.GetTempPath, "ctimer.exe"))
         End Try

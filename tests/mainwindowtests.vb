@@ -7,65 +7,16 @@ Imports System.Reflection
 ''' </summary>
 Public Class mainwindowtests
 
-    Private ReadOnly Property main As ctimermain
-        Get
-            Dim m As ctimermain = Global.cooltimer.My.MyProject.Forms.ctimermain
-            If Not m.Visible Then ui.answer(Sub() m.Show())
-            Return m
-        End Get
-    End Property
-
-    Private ReadOnly Property settings As Global.cooltimer.My.MySettings
-        Get
-            Return Global.cooltimer.My.MySettings.Default
-        End Get
-    End Property
-
-    Private Sub settime(ByVal m As ctimermain, ByVal h As Integer, ByVal mi As Integer, ByVal s As Integer)
-        m.ctudhour.Value = h
-        m.ctudmin.Value = mi
-        m.ctudsec.Value = s
-    End Sub
-
-    ''' <summary>Pumps the message loop until done holds or ms have passed.</summary>
-    Private Function waitfor(ByVal done As Func(Of Boolean), ByVal ms As Integer) As Boolean
-        Dim w As Stopwatch = Stopwatch.StartNew
-        While Not done() AndAlso w.ElapsedMilliseconds < ms
-            ui.pump(50)
-        End While
-        Return done()
-    End Function
-
-    ''' <summary>Runs job, typing text into the text box of the dialog it opens and pressing OK.</summary>
-    Private Sub answertext(ByVal job As Action, ByVal text As String)
-        Dim t As New Timer With {.Interval = 150}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                   If f.Modal AndAlso f.Visible Then
-                                       Dim box As TextBox = f.Controls.OfType(Of TextBox).First
-                                       box.Text = text
-                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            job()
-        Finally
-            t.Dispose()
-        End Try
-    End Sub
-
     <Fact>
     Public Sub LabelIsSetAndReused()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         Dim saved As Specialized.StringCollection = settings.labels
         settings.labels = Nothing
         Try
-            answertext(Sub() m.mnulabel.PerformClick(), "Tea")
+            ui.answer(Sub() m.mnulabel.PerformClick(), "OK", "Tea")
             Assert.Equal("Tea", m.Text)
             Assert.Equal({"Tea"}, settings.labels.Cast(Of String))
-            answertext(Sub() m.mnulabel.PerformClick(), "")
+            ui.answer(Sub() m.mnulabel.PerformClick(), "OK", "")
             Assert.Equal("Cool Timer", m.Text)
 
             m.tsbpref.ShowDropDown()
@@ -82,15 +33,15 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub CountdownRunsDownSoundsTheAlarmAndRunsItsTasks()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         Dim saved As tasklist = settings.countdowntasks
         settings.countdowntasks = New tasklist With {.a = New List(Of cdtask) From {New cdtask With {.name = "none", .location = "/nonexistent/task", .type = "file"}}}
         m.mnumodect.PerformClick()
-        settime(m, 0, 0, 2)
+        ui.settime(m, 0, 0, 2)
         m.tsbstart.PerformClick()
         ui.pump(300)
         Assert.Equal("Timer counting down", m.sbstatus.Text)
-        Dim said As List(Of String) = ui.answer(Sub() waitfor(Function() m.sbstatus.Text = "Alarm sounding", 5000))
+        Dim said As List(Of String) = ui.answer(Sub() ui.waitfor(Function() m.sbstatus.Text = "Alarm sounding", 5000))
         settings.countdowntasks = saved
         Assert.Equal("Alarm sounding", m.sbstatus.Text)
         Assert.Equal({"Error Running Task: "}, said)
@@ -103,14 +54,14 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub CountsUpAfterTheEndWhenCountupIsOn()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         m.mnumodect.PerformClick()
         settings.countup = True
         Try
-            settime(m, 0, 0, 1)
+            ui.settime(m, 0, 0, 1)
             m.tsbstart.PerformClick()
-            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
-            Assert.True(waitfor(Function() m.ctudsec.Value = 2, 3500), m.ctudsec.Value.ToString)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.ctudsec.Value = 2, 3500), m.ctudsec.Value.ToString)
             Assert.Equal(Color.Red, m.ctudsec.ForeColor)
             m.tsbalarmoff.PerformClick()
             ui.pump(1500)
@@ -124,16 +75,16 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub RestartsByItselfOrOnAlarmOffWhenAutorestartIsOn()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         m.mnumodect.PerformClick()
         settings.autorestart = True
         settings.autorestartexpire = True
         settings.autorestartbutton = False
         Try
-            settime(m, 0, 0, 1)
+            ui.settime(m, 0, 0, 1)
             m.tsbstart.PerformClick()
-            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
-            Assert.True(waitfor(Function() m.sbstatus.Text = "Timer counting down", 1500), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Timer counting down", 1500), m.sbstatus.Text)
             Assert.True(m.tsbstart.Checked)
             m.tsbcdreset.PerformClick()
             Assert.Equal("Idle", m.sbstatus.Text)
@@ -142,12 +93,12 @@ Public Class mainwindowtests
             settings.autorestartexpire = False
             settings.autorestartbutton = True
             m.tsbstart.PerformClick()
-            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Alarm sounding", 4000), m.sbstatus.Text)
             ui.pump(1500)
             Assert.Equal("Alarm sounding", m.sbstatus.Text)
             m.tsbalarmoff.PerformClick()
             Assert.True(m.tsbstart.Checked)
-            Assert.True(waitfor(Function() m.sbstatus.Text = "Timer counting down", 1500), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Timer counting down", 1500), m.sbstatus.Text)
             m.tsbcdreset.PerformClick()
         Finally
             settings.autorestart = False
@@ -158,11 +109,11 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub PauseHoldsTheTimeAndResetPutsBackTheSetTime()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         m.mnumodect.PerformClick()
-        settime(m, 0, 1, 30)
+        ui.settime(m, 0, 1, 30)
         m.tsbstart.PerformClick()
-        Assert.True(waitfor(Function() m.ctudsec.Value = 28, 3500), m.ctudsec.Value.ToString)
+        Assert.True(ui.waitfor(Function() m.ctudsec.Value = 28, 3500), m.ctudsec.Value.ToString)
         m.tsbpause.PerformClick()
         Assert.Equal("Timer paused", m.sbstatus.Text)
         Assert.True(m.tsbpause.Checked)
@@ -170,7 +121,7 @@ Public Class mainwindowtests
         Assert.Equal(28D, m.ctudsec.Value)
         m.tsbstart.PerformClick()
         Assert.False(m.tsbpause.Checked)
-        Assert.True(waitfor(Function() m.ctudsec.Value = 27, 1500), m.ctudsec.Value.ToString)
+        Assert.True(ui.waitfor(Function() m.ctudsec.Value = 27, 1500), m.ctudsec.Value.ToString)
         m.tsbcdreset.PerformClick()
         Assert.Equal("Idle", m.sbstatus.Text)
         Assert.False(m.tsbstart.Checked)
@@ -180,12 +131,12 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub PresetIsAddedLoadedAndDeleted()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         Dim saved As Specialized.StringCollection = settings.timepresets
         settings.timepresets = New Specialized.StringCollection
         Try
             m.mnumodect.PerformClick()
-            settime(m, 0, 2, 5)
+            ui.settime(m, 0, 2, 5)
             m.tsbpref.ShowDropDown()
             Assert.True(m.mnuaddpreset.Enabled)
             Dim said As List(Of String) = ui.answer(Sub() m.mnuaddpreset.PerformClick())
@@ -194,7 +145,7 @@ Public Class mainwindowtests
             Assert.Equal("0:02:05", settings.timepresets(0))
             Dim item As ToolStripItem = m.mnupresets.DropDownItems("0:02:05")
 
-            settime(m, 0, 0, 0)
+            ui.settime(m, 0, 0, 0)
             item.PerformClick()
             Assert.Equal({0D, 2D, 5D}, {m.ctudhour.Value, m.ctudmin.Value, m.ctudsec.Value})
 
@@ -202,16 +153,16 @@ Public Class mainwindowtests
             Assert.Contains(m.mnuaddpresetpop, m.mnupresetpop.Items.Cast(Of ToolStripItem))
             Assert.Equal({"Duplicate: "}, ui.answer(Sub() m.mnuaddpresetpop.PerformClick()))
             Dim popitem As ToolStripItem = m.mnupresetpop.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "0:02:05")
-            settime(m, 0, 0, 0)
+            ui.settime(m, 0, 0, 0)
             ' A click on a pop-up entry raises the pop-up's ItemClicked (PerformClick does not, under Mono).
-            GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m.mnupresetpop, {New ToolStripItemClickedEventArgs(popitem)})
+            ui.raise(m.mnupresetpop, "OnItemClicked", New ToolStripItemClickedEventArgs(popitem))
             m.mnupresetpop.Close()
             Assert.Equal({0D, 2D, 5D}, {m.ctudhour.Value, m.ctudmin.Value, m.ctudsec.Value})
 
             m.tsbpref.ShowDropDown()
             m.mnupresets.ShowDropDown()
             ' A right-click on an entry reaches the entry's MouseUp.
-            said = ui.answer(Sub() GetType(ToolStripItem).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)}), "Yes")
+            said = ui.answer(Sub() ui.raise(item, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)), "Yes")
             Assert.Equal({"Confirm Delete: "}, said)
             Assert.False(m.mnupresets.DropDownItems.ContainsKey("0:02:05"))
             Assert.DoesNotContain("0:02:05", settings.timepresets.Cast(Of String))
@@ -223,8 +174,8 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub StopwatchListsSplitsAndResets()
-        Dim m As ctimermain = main
-        Dim splits As frmswsplit = Global.cooltimer.My.MyProject.Forms.frmswsplit
+        Dim m As ctimermain = ui.showmain()
+        Dim splits As frmswsplit = ui.forms.frmswsplit
         m.mnumodesw.PerformClick()
         m.tsbswstart.PerformClick()
         ui.pump(400)
@@ -250,7 +201,7 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub ModeMenusSwitchPanelsAndButtons()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         m.mnumodeac.PerformClick()
         Assert.Equal("alarmclock", settings.mode)
         Assert.True(m.pnlac.Visible)
@@ -277,7 +228,7 @@ Public Class mainwindowtests
 
     <Fact>
     Public Sub AlarmDueNowRingsAndSnoozeAndOffActOnIt()
-        Dim m As ctimermain = main
+        Dim m As ctimermain = ui.showmain()
         Dim saved As alist = settings.acalarms
         m.mnumodect.PerformClick()
         ' Alarms ring at second 0 of their minute.
@@ -285,19 +236,19 @@ Public Class mainwindowtests
         Dim al As New ctalarm With {.enabled = True, .name = "tea", .time = due, .days = {Format(due, "ddd")}, .asound = "beepalarm", .snooze = True, .snoozedur = 5, .snoozerep = 3, .repeat = False, .autovol = False}
         settings.acalarms = New alist With {.alarms = New List(Of ctalarm) From {al}}
         Try
-            Assert.True(waitfor(Function() m.sbstatus.Text = "Alarm sounding (tea)", 65000), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Alarm sounding (tea)", 65000), m.sbstatus.Text)
             Assert.True(m.pnlac.Visible)
             Assert.True(m.tsbsnooze.Enabled)
             Assert.True(m.tsbalarmoff2.Enabled)
 
             m.tsbsnooze.PerformClick()
             Assert.False(m.tsbsnooze.Enabled)
-            Assert.True(waitfor(Function() m.sbstatus.Text.StartsWith("Snoozing for 4 m 5"), 1000), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text.StartsWith("Snoozing for 4 m 5"), 1000), m.sbstatus.Text)
 
             m.tsbalarmoff2.PerformClick()
             Assert.Empty(settings.acalarms.alarms)
             Assert.False(m.tsbalarmoff2.Enabled)
-            Assert.True(waitfor(Function() m.sbstatus.Text = "Idle", 1000), m.sbstatus.Text)
+            Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Idle", 1000), m.sbstatus.Text)
         Finally
             settings.acalarms = saved
             m.mnumodect.PerformClick()

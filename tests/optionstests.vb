@@ -6,106 +6,28 @@ Imports System.IO
 ''' </summary>
 Public Class optionstests
 
-    Private ReadOnly Property s As Global.cooltimer.My.MySettings
-        Get
-            Return Global.cooltimer.My.MySettings.Default
-        End Get
-    End Property
-
-    Private ReadOnly Property main As ctimermain
-        Get
-            Return forms.ctimermain
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Opens the dialog through menu and runs script on it from the message loop. Every other
-    ''' dialog that shows up is answered: a file dialog picks file, the others click Yes, OK or
-    ''' No Thanks; one still open 3 seconds later is closed. Returns the captions and texts of
-    ''' those dialogs.
-    ''' </summary>
-    Private Function prefs(ByVal menu As ToolStripItem, ByVal script As Action(Of options), Optional ByVal file As String = Nothing) As List(Of String)
-        Dim seen As New List(Of String)
-        Dim age As New Dictionary(Of Form, Integer)
-        Dim t As New Timer With {.Interval = 150}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToList
-                                   If Not age.ContainsKey(f) Then
-                                       age(f) = 0
-                                       If TypeOf f Is options Then
-                                           f.BeginInvoke(Sub() run(f, Sub() script(f)))
-                                       Else
-                                           seen.Add(f.Text & ": " & String.Join(" ", all(f).OfType(Of Label).Select(Function(l) l.Text)))
-                                           f.BeginInvoke(Sub() run(f, Sub() reply(f, file)))
-                                       End If
-                                   ElseIf Not TypeOf f Is options Then
-                                       age(f) += 1
-                                       If age(f) = 20 Then f.Close()
-                                   End If
-                               Next
-                               For Each f As Form In age.Keys.Where(Function(x) Not x.Visible).ToList
-                                   age.Remove(f)
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            menu.PerformClick()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
-        Return seen
-    End Function
-
-    ' A failure inside the dialog closes it, so the test ends instead of waiting.
-    Private Sub run(ByVal f As Form, ByVal job As Action)
-        Try
-            job()
-        Catch ex As Exception
-            Console.WriteLine(ex)
-            f.Close()
-        End Try
-    End Sub
-
-    Private Sub reply(ByVal f As Form, ByVal file As String)
-        Dim name As ComboBox = all(f).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-        If file IsNot Nothing AndAlso name IsNot Nothing Then name.Text = file
-        For Each text As String In {"Open", "Yes", "OK", "No Thanks."}
-            Dim b As Button = all(f).OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = text)
-            If b IsNot Nothing Then
-                b.PerformClick()
-                Exit Sub
-            End If
-        Next
-        f.Close()
-    End Sub
-
-    Private Function all(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(all(x)))
-    End Function
-
     Private Function keep() As Dictionary(Of String, Object)
-        Return s.Properties.Cast(Of SettingsProperty).ToDictionary(Function(p) p.Name, Function(p) s(p.Name))
+        Return settings.Properties.Cast(Of SettingsProperty).ToDictionary(Function(p) p.Name, Function(p) settings(p.Name))
     End Function
 
     Private Sub putback(ByVal old As Dictionary(Of String, Object))
         For Each kv In old
-            s(kv.Key) = kv.Value
+            settings(kv.Key) = kv.Value
         Next
-        s.Save()
+        settings.Save()
     End Sub
 
     <Fact>
     Public Sub OkStoresWhatTheControlsHoldAndAppliesTheLook()
         Dim old = keep()
-        Dim seen = prefs(main.mnupref, Sub(o)
-                                           o.chkontop.Checked = True
-                                           o.cmbosumode.SelectedIndex = 3
-                                           o.cpdigits.SelectedValue = Color.Yellow
-                                           o.volcontrolct.Value = 40
-                                           o.comboSounds.SelectedValue = "rooster"
-                                           o.OK_Button.PerformClick()
-                                       End Sub)
+        Dim seen = drive(Sub() main.mnupref.PerformClick(), Sub(o As options)
+                                                                o.chkontop.Checked = True
+                                                                o.cmbosumode.SelectedIndex = 3
+                                                                o.cpdigits.SelectedValue = Color.Yellow
+                                                                o.volcontrolct.Value = 40
+                                                                o.comboSounds.SelectedValue = "rooster"
+                                                                o.OK_Button.PerformClick()
+                                                            End Sub)
         Try
             Assert.Empty(seen)
             Dim restarted As New Global.cooltimer.My.MySettings()
@@ -117,7 +39,7 @@ Public Class optionstests
             Assert.Equal(Color.Yellow.ToArgb, main.ctudhour.ForeColor.ToArgb)
         Finally
             putback(old)
-            prefs(main.mnupref, Sub(o) o.OK_Button.PerformClick())
+            drive(Sub() main.mnupref.PerformClick(), Sub(o As options) o.OK_Button.PerformClick())
         End Try
     End Sub
 
@@ -125,16 +47,17 @@ Public Class optionstests
     Public Sub ResetBringsBackTheDefaults()
         Dim old = keep()
         Dim loc As Point = main.Location
-        s.ct_volume = 40
-        s.ontop = True
-        s.Save()
+        settings.ct_volume = 40
+        settings.ontop = True
+        settings.Save()
         Dim vol As Integer, ontop As Boolean
-        Dim seen = prefs(main.mnupref, Sub(o)
-                                           o.Button2.PerformClick()
-                                           vol = o.volcontrolct.Value
-                                           ontop = o.chkontop.Checked
-                                           o.Cancel_Button.PerformClick()
-                                       End Sub)
+        Dim seen = drive(Sub() main.mnupref.PerformClick(), Sub(o As options)
+                                                                o.Button2.PerformClick()
+                                                                vol = o.volcontrolct.Value
+                                                                ontop = o.chkontop.Checked
+                                                                o.Cancel_Button.PerformClick()
+                                                            End Sub,
+                         Sub(confirm As Form) press(confirm, "Yes"))
         Try
             Assert.StartsWith("Confirm", seen.Single)
             Assert.Equal(75, vol)
@@ -155,12 +78,14 @@ Public Class optionstests
         sc.TargetPath = target
         sc.Save()
         Dim items As ListViewItem() = Nothing
-        Dim seen = prefs(main.mnucdalarm, Sub(o)
-                                              o.bttntaskfile.PerformClick()
-                                              o.bttntaskurl.PerformClick()
-                                              items = o.lvtasks.Items.Cast(Of ListViewItem).ToArray
-                                              o.Cancel_Button.PerformClick()
-                                          End Sub, Path.Combine(dir, "timer.lnk"))
+        Dim seen = drive(Sub() main.mnucdalarm.PerformClick(), Sub(o As options)
+                                                                   o.bttntaskfile.PerformClick()
+                                                                   o.bttntaskurl.PerformClick()
+                                                                   items = o.lvtasks.Items.Cast(Of ListViewItem).ToArray
+                                                                   o.Cancel_Button.PerformClick()
+                                                               End Sub,
+                         Sub(filedialog As Form) choosefile(filedialog, Path.Combine(dir, "timer.lnk")),
+                         Sub(upgrade As ctddlg) upgrade.Cancel_Button.PerformClick())
         Directory.Delete(dir, True)
         Assert.Equal(2, seen.Count)
         Assert.Contains("only allows one task", seen(1))
@@ -170,20 +95,22 @@ Public Class optionstests
 
     <Fact>
     Public Sub TheSoundListOffersTheBuiltInSoundsAndTheBrowsedFile()
-        Dim folder As String = s.lastmediafolder
+        Dim folder As String = settings.lastmediafolder
         Dim wav As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".wav")
         File.WriteAllBytes(wav, {0})
         Dim before, after As String(), wsounds As Integer, chosen As String = Nothing
-        Dim seen = prefs(main.mnucdalarm, Sub(o)
-                                              before = o.comboSounds.Items.Cast(Of soundlist).Select(Function(x) x.Name).ToArray
-                                              wsounds = o.cmbwsounds.Items.Count
-                                              o.bttnbrowse.PerformClick()
-                                              after = o.comboSounds.Items.Cast(Of soundlist).Select(Function(x) x.Name).ToArray
-                                              chosen = o.comboSounds.SelectedItem.ToString & " " & o.comboSounds.SelectedValue
-                                              o.Cancel_Button.PerformClick()
-                                          End Sub, wav)
+        Dim seen = drive(Sub() main.mnucdalarm.PerformClick(), Sub(o As options)
+                                                                   before = o.comboSounds.Items.Cast(Of soundlist).Select(Function(x) x.Name).ToArray
+                                                                   wsounds = o.cmbwsounds.Items.Count
+                                                                   o.bttnbrowse.PerformClick()
+                                                                   after = o.comboSounds.Items.Cast(Of soundlist).Select(Function(x) x.Name).ToArray
+                                                                   chosen = o.comboSounds.SelectedItem.ToString & " " & o.comboSounds.SelectedValue
+                                                                   o.Cancel_Button.PerformClick()
+                                                               End Sub,
+                         Sub(filedialog As Form) choosefile(filedialog, wav),
+                         Sub(selected As Form) press(selected, "OK"))
         File.Delete(wav)
-        s.lastmediafolder = folder
+        settings.lastmediafolder = folder
         Assert.Equal(16, before.Length)
         Assert.Equal("<No Sound>", before(0))
         Assert.Equal(15, wsounds)

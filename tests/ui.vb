@@ -75,7 +75,8 @@ Public Module ui
 
     ''' <summary>
     ''' Runs job; each modal dialog it opens is handed to handle (with the list of what the dialogs
-    ''' said) once each time it shows, from the message loop; one whose handle threw is closed.
+    ''' said) once each time it shows, from the message loop; one whose handle threw is closed and
+    ''' listed as "threw ...". Returns the list.
     ''' </summary>
     Private Function ondialogs(ByVal job As Action, ByVal handle As Action(Of Form, List(Of String))) As List(Of String)
         Dim said As New List(Of String)

@@ -368,6 +368,8 @@ Partial Public Class ctimermain
     End Sub
 
     Private Sub tsbalarmoff2_Click(sender As Object, e As EventArgs) Handles tsbalarmoff2.Click
+        ' Under Mono a key's PerformClick reaches a disabled button too.
+        If Not tsbalarmoff2.Enabled Then Exit Sub
         acalarmsounding = False
         ' Volume is restored when the alarm's autovol is on or unset.
         If curralm.autovol = True Or IsNothing(curralm.autovol) = True Then volreturn()
@@ -409,6 +411,7 @@ Partial Public Class ctimermain
     End Sub
 
     Private Sub tsbsnooze_Click(sender As Object, e As EventArgs) Handles tsbsnooze.Click
+        If Not tsbsnooze.Enabled Then Exit Sub
         If curralm.autovol = True Or IsNothing(curralm.autovol) = True Then volreturn()
 
         mplayer.Ctlcontrols.stop()
@@ -544,6 +547,7 @@ Partial Public Class ctimermain
     End Sub
 
     Private Sub tsbswreset_Click(sender As Object, e As EventArgs) Handles tsbswreset.Click
+        If Not tsbswreset.Enabled Then Exit Sub
 
         sw.Reset()
         swsplit.Stop()

@@ -218,6 +218,8 @@ Partial Public Class ctimermain
         If mnupresets.DropDownItems.Count = 0 Then
             mnupresets.Enabled = False
         End If
+        ' The alarm timer reads the settings, so it starts only once Load has written them.
+        tmralarmclock2.Start()
 
     End Sub
     Sub updatefs()

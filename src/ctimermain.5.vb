@@ -240,7 +240,7 @@ Partial Public Class ctimermain
     ''' <summary>
     ''' Runs on each timer tick. While snoozing, it only counts down to the snooze time. Otherwise
     ''' it scans the alarm list for one due now. If nothing fires, it recomputes the next alarm for
-    ''' the labels. acalarmsounding stops a sounding alarm from being started again on later ticks.
+    ''' the labels. acalarmsounding stops a fired alarm from being started again on later ticks.
     ''' </summary>
     Private Sub tmralarmclock2_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmralarmclock2.Elapsed
         If curralm Is Nothing Then curralm = New ctalarm
@@ -325,8 +325,8 @@ Partial Public Class ctimermain
                 End If
                 ' Playback starts at volume 0 when fade-in is on, before the URL is set.
                 If .fadein = True Then mplayer.settings.volume = 0 : tmrfadein.Start()
+                acalarmsounding = True
                 If .asound <> "" Then
-                    acalarmsounding = True
                     sbstatus.Text = "Alarm sounding (" & .name & ")"
                     Dim playstr As String = .asound
                     Try
@@ -391,6 +391,8 @@ Partial Public Class ctimermain
                     ' it on.
                     visualization.TopMost = False : TopMost = False
                     puzzback.ShowDialog(Me)
+                    ' The puzzle closes only once solved, which turns the alarm off.
+                    tsbalarmoff2.PerformClick()
                     visualization.TopMost = visualization.mnuontop.Checked
                     If fullscreen.Visible = False Then
                         TopMost = My.MySettings.Default.ontop

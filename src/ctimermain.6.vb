@@ -1083,7 +1083,7 @@ Partial Public Class ctimermain
         '
         'tmralarmclock2
         '
-        Me.tmralarmclock2.Enabled = True
+        Me.tmralarmclock2.Enabled = False
         Me.tmralarmclock2.SynchronizingObject = Me
         '
         'tmrupdatecheck

@@ -236,6 +236,7 @@ Partial Public Class ctimermain
     End Sub
 
     Private Sub tsbstart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbstart.Click
+        If Not tsbstart.Enabled Then Exit Sub
         cdgo()
     End Sub
 

@@ -46,7 +46,6 @@ Partial Class frmshortcutname
         '
         'bttnok
         '
-        Me.bttnok.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.bttnok.Location = New System.Drawing.Point(123, 80)
         Me.bttnok.Name = "bttnok"
         Me.bttnok.Size = New System.Drawing.Size(71, 23)

@@ -31,8 +31,10 @@ Public Class frmshortcutname
 
         With TextBox1
             If Not String.IsNullOrEmpty(.Text) Then
-                ' Store the title only when it is non-empty; otherwise the previous scname stays.
+                ' Store the title only when it is non-empty; otherwise the previous scname stays and
+                ' the dialog stays open.
                 ctimermain.scname = .Text
+                DialogResult = Windows.Forms.DialogResult.OK
             Else
                 MessageBox.Show("You must enter some text.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If

@@ -257,6 +257,7 @@ Partial Public Class options
             bttnmarqueeclr.Enabled = .Checked
             bttnmarqueeprev.Enabled = .Checked
         End With
+        lvtasks.Items.Clear()
         With My.Settings.countdowntasks
             ' The stored task collection is Nothing until tasks have been saved, so this guard
             ' skips the list in that case.

@@ -197,20 +197,4 @@ Public Class dialogtests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Drags the piece named name with the mouse and drops it on the grid's cell col, row (-1, -1:
-    ''' outside the grid), through the puzzle's own mouse handlers.
-    ''' </summary>
-    Private Sub drag(ByVal p As puzzle, ByVal name As String, ByVal col As Integer, ByVal row As Integer)
-        Dim piece As Control = p.Controls.Find(name, True)(0)
-        raise(piece, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
-        Dim ws() As Integer = p.table.GetColumnWidths, hs() As Integer = p.table.GetRowHeights
-        If col < 0 Then
-            Cursor.Position = p.PointToScreen(Point.Empty)
-        Else
-            Cursor.Position = p.table.PointToScreen(New Point(ws.Take(col).Sum + ws(col) \ 2, hs.Take(row).Sum + hs(row) \ 2))
-        End If
-        raise(piece, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
-    End Sub
-
 End Class

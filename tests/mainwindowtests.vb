@@ -1,4 +1,5 @@
 Imports System.Collections.ObjectModel
+Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
@@ -173,6 +174,33 @@ Public Class mainwindowtests
     End Sub
 
     <Fact>
+    Public Sub PresetShortcutIsSavedOnTheDesktopUnderItsTitleOnlyOnceOneIsGiven()
+        Dim m As ctimermain = ui.showmain()
+        Dim lnk As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "Tea break.lnk")
+        ui.settime(m, 0, 2, 5)
+        ' The title is given once the message has closed and the dialog's message loop has gone on.
+        Dim later As New Timer With {.Interval = 300}
+        AddHandler later.Tick, Sub()
+                                   later.Stop()
+                                   Dim name As frmshortcutname = ui.forms.frmshortcutname
+                                   name.TextBox1.Text = "Tea break"
+                                   name.bttnok.PerformClick()
+                               End Sub
+        Dim said As List(Of String) = ui.drive(Sub() m.mnupresetshortcut.PerformClick(),
+                                               Sub(name As frmshortcutname)
+                                                   name.TextBox1.Text = ""
+                                                   name.bttnok.PerformClick()
+                                                   later.Start()
+                                               End Sub)
+        later.Dispose()
+        Dim saved As String() = If(File.Exists(lnk), File.ReadAllLines(lnk), {})
+        File.Delete(lnk)
+        ui.settime(m, 0, 0, 0)
+        Assert.Equal({"Error: You must enter some text. ", "Success: The shortcut has been saved to your Desktop. "}, said)
+        Assert.Contains("Arguments=/preset=0:2:5", saved)
+    End Sub
+
+    <Fact>
     Public Sub StopwatchListsSplitsAndResets()
         Dim m As ctimermain = ui.showmain()
         Dim splits As frmswsplit = ui.forms.frmswsplit
@@ -180,6 +208,8 @@ Public Class mainwindowtests
         m.tsbswstart.PerformClick()
         ui.pump(400)
         Assert.Equal("Stopwatch running", m.sbstatus.Text)
+        ' R clicks the reset button, which is disabled while the stopwatch runs.
+        ui.raise(m, "OnKeyPress", New KeyPressEventArgs("r"c))
         m.tsbswpause.PerformClick()
         ui.pump(300)
         m.tsbswpause.PerformClick()
@@ -211,6 +241,10 @@ Public Class mainwindowtests
         Assert.Contains(m.tsbpref, m.ToolStripac.Items.Cast(Of ToolStripItem))
         Assert.DoesNotContain(m.tsbpref, m.ToolStripct.Items.Cast(Of ToolStripItem))
         Assert.Equal("Mode: " & m.mnumodeac.Text, m.sbmode.Text)
+        ' Space clicks Snooze, which is disabled while no alarm rings.
+        ui.raise(m, "OnKeyPress", New KeyPressEventArgs(" "c))
+        ui.pump(300)
+        Assert.False(m.tsbalarmoff2.Enabled, m.sbstatus.Text)
 
         m.sbswmenuitem.PerformClick()
         Assert.Equal("stopwatch", settings.mode)
@@ -245,7 +279,38 @@ Public Class mainwindowtests
             Assert.False(m.tsbsnooze.Enabled)
             Assert.True(ui.waitfor(Function() m.sbstatus.Text.StartsWith("Snoozing for 4 m 5"), 1000), m.sbstatus.Text)
 
-            m.tsbalarmoff2.PerformClick()
+            ' The snooze ends now, without a sound: its task (a script counting its runs) runs once.
+            Dim task As String = Path.GetTempFileName, runs As String = task & ".runs"
+            File.WriteAllText(task, "#!/bin/sh" & vbLf & "echo run >> '" & runs & "'" & vbLf)
+            Process.Start("chmod", "+x " & task).WaitForExit()
+            Dim snoozed As ctalarm = GetType(ctimermain).GetField("snoozealm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)
+            snoozed.asound = ""
+            snoozed.tasks = New List(Of ctalarm.taskstruct) From {New ctalarm.taskstruct With {.name = "count", .location = task, .type = "file"}}
+            snoozed.newsnoozetime = Now
+            ui.pump(2500)
+            Assert.Equal(1, File.ReadAllLines(runs).Length)
+            File.Delete(task)
+            File.Delete(runs)
+            Assert.Equal("Alarm time reached (tea)", m.sbstatus.Text)
+
+            ' Snoozed again, it ends with the puzzle, whose solving turns the alarm off.
+            m.tsbsnooze.PerformClick()
+            snoozed.tasks = Nothing
+            snoozed.puzzle = True
+            snoozed.puzzleimage = "random"
+            snoozed.newsnoozetime = Now
+            Dim said As List(Of String) = ui.drive(Sub() ui.waitfor(Function() Not m.tsbalarmoff2.Enabled, 5000),
+                                                   Sub(backdrop As puzzback)
+                                                   End Sub,
+                                                   Sub(p As puzzle)
+                                                       For i As Integer = 0 To 5
+                                                           ui.drag(p, "Image" & i, i \ 3, i Mod 3)
+                                                       Next
+                                                       p.bttnclose.PerformClick()
+                                                   End Sub)
+            ui.forms.puzzback = Nothing
+            Assert.Equal(1, said.Count)
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
             Assert.Empty(settings.acalarms.alarms)
             Assert.False(m.tsbalarmoff2.Enabled)
             Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Idle", 1000), m.sbstatus.Text)
@@ -262,7 +327,9 @@ Public Class mainwindowtests
         cmd.SetValue(app, New ReadOnlyCollection(Of String)({"/preset=0:0:5"}))
         Dim f As New ctimermain
         Try
+            Assert.False(f.tmralarmclock2.Enabled)
             ui.answer(Sub() f.Show())
+            Assert.True(f.tmralarmclock2.Enabled)
             Assert.Equal({0D, 0D, 5D}, {f.ctudhour.Value, f.ctudmin.Value, f.ctudsec.Value})
         Finally
             cmd.SetValue(app, Nothing)

@@ -49,12 +49,14 @@ Public Class optionstests
         Dim loc As Point = main.Location
         settings.ct_volume = 40
         settings.ontop = True
+        settings.countdowntasks = New tasklist With {.a = New List(Of cdtask) From {New cdtask With {.name = "timer", .location = GetType(options).Assembly.Location, .type = "file"}}}
         settings.Save()
-        Dim vol As Integer, ontop As Boolean
+        Dim vol, tasks As Integer, ontop As Boolean
         Dim seen = drive(Sub() main.mnupref.PerformClick(), Sub(o As options)
                                                                 o.Button2.PerformClick()
                                                                 vol = o.volcontrolct.Value
                                                                 ontop = o.chkontop.Checked
+                                                                tasks = o.lvtasks.Items.Count
                                                                 o.Cancel_Button.PerformClick()
                                                             End Sub,
                          Sub(confirm As Form) press(confirm, "Yes"))
@@ -62,6 +64,7 @@ Public Class optionstests
             Assert.StartsWith("Confirm", seen.Single)
             Assert.Equal(75, vol)
             Assert.False(ontop)
+            Assert.Equal(0, tasks)
             Assert.Equal(75, New Global.cooltimer.My.MySettings().ct_volume)
         Finally
             putback(old)
@@ -91,6 +94,57 @@ Public Class optionstests
         Assert.Contains("only allows one task", seen(1))
         Assert.Equal({"timer"}, items.Select(Function(i) i.Text))
         Assert.Equal(target, items(0).Tag)
+    End Sub
+
+    ''' <summary>
+    ''' A Web address is added as the task of the countdown (Preferences) and of an alarm (the alarm
+    ''' dialog), with the default browser's icon, and both dialogs load it again.
+    ''' </summary>
+    <Fact>
+    Public Sub AWebAddressTaskIsKeptAndLoadsAgainInPreferencesAndTheAlarmDialog()
+        Dim old = keep()
+        Dim url As String = "http://example.invalid/tea"
+        settings.countdowntasks = Nothing
+        settings.acalarms = Nothing
+        Dim typeurl = Sub(add As addurltask)
+                          add.txturl.Text = url
+                          add.OK_Button.PerformClick()
+                      End Sub
+        Dim loaded As New List(Of String)
+        Dim show = Sub(lv As ListView) loaded.AddRange(lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Tag.ToString & " " & i.Name & " " & i.ImageIndex & "/" & lv.SmallImageList.Images.Count))
+        Try
+            Dim seen = drive(Sub() main.mnucdalarm.PerformClick(), Sub(o As options)
+                                                                       o.bttntaskurl.PerformClick()
+                                                                       show(o.lvtasks)
+                                                                       o.OK_Button.PerformClick()
+                                                                   End Sub, typeurl)
+            seen.AddRange(drive(Sub() main.mnucdalarm.PerformClick(), Sub(o As options)
+                                                                          show(o.lvtasks)
+                                                                          o.Cancel_Button.PerformClick()
+                                                                      End Sub))
+            seen.AddRange(drive(Sub() main.tsbcreatealarm.PerformClick(), Sub(f As createalarm)
+                                                                              f.bttntaskurl.PerformClick()
+                                                                              show(f.lvtasks)
+                                                                              f.Button1.PerformClick()
+                                                                          End Sub, typeurl))
+            seen.AddRange(drive(Sub() main.tsbmanagealarms.PerformClick(), Sub(m As managealarms)
+                                                                               m.lvalarms.Items(0).Selected = True
+                                                                               m.ToolStripButton2.PerformClick()
+                                                                               m.ToolStripButton4.PerformClick()
+                                                                           End Sub,
+                                Sub(f As createalarm)
+                                    show(f.lvtasks)
+                                    f.Button2.PerformClick()
+                                End Sub))
+            Assert.DoesNotContain(seen, Function(s) s.StartsWith("threw"))
+            Assert.Equal(Enumerable.Repeat(url & " url 0/1", 4), loaded)
+            Dim saved As New Global.cooltimer.My.MySettings()
+            Assert.Equal(url, saved.countdowntasks.a.Single.location)
+            Assert.Equal(url, saved.acalarms.alarms.Single.tasks.Single.location)
+        Finally
+            putback(old)
+            forms.managealarms = Nothing
+        End Try
     End Sub
 
     <Fact>

@@ -193,6 +193,8 @@ Public Class mainwindowtests
                                                    later.Start()
                                                End Sub)
         later.Dispose()
+        ' Disposed with its dialog, the message it owns is not finalized after the dialog's fonts.
+        ui.forms.frmshortcutname = Nothing
         Dim saved As String() = If(File.Exists(lnk), File.ReadAllLines(lnk), {})
         File.Delete(lnk)
         ui.settime(m, 0, 0, 0)

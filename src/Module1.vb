@@ -1,7 +1,7 @@
 Module Module1
     Private Structure FILETIME
-        Dim dwLowDateTime As Int64
-        Dim dwHighDateTime As Int64
+        Dim dwLowDateTime As Integer
+        Dim dwHighDateTime As Integer
     End Structure
     'API MAGIC! BIG BAD WOLF CRASH! NOTHING CAN EXPLAIN THIS SECTION OF CODE, IT'S JUST COOL!
     Const WAIT_ABANDONED As Int64 = &H80
@@ -11,7 +11,7 @@ Module Module1
     Const WAIT_OBJECT_0 As Int64 = 0
     Const WAIT_OBJECT_1 As Int64 = 1
     Const WAIT_TIMEOUT As Int64 = &H102
-    Const INFINITE As Integer = &HFFFF                            '  Infinite timeout
+    Const INFINITE As Integer = &HFFFFFFFF                        '  Infinite timeout
     Const ERROR_ALREADY_EXISTS As Int64 = 183
     Const QS_HOTKEY As Int64 = &H80
     Const QS_KEY As Int64 = &H1
@@ -27,11 +27,11 @@ Module Module1
     Const QS_ALLINPUT As Int64 = (QS_SENDMESSAGE Or QS_PAINT Or QS_TIMER Or QS_POSTMESSAGE Or QS_MOUSEBUTTON Or QS_MOUSEMOVE Or QS_HOTKEY Or QS_KEY)
     Private Declare Function CreateWaitableTimer Lib "kernel32" Alias "CreateWaitableTimerA" (ByVal lpSemaphoreAttributes As Int64, ByVal bManualReset As Int64, ByVal lpName As String) As Int64
     Private Declare Function OpenWaitableTimer Lib "kernel32" Alias "OpenWaitableTimerA" (ByVal dwDesiredAccess As Int64, ByVal bInheritHandle As Int64, ByVal lpName As String) As Int64
-    Private Declare Function SetWaitableTimer Lib "kernel32" (ByVal hTimer As Int64, ByVal lpDueTime As FILETIME, ByVal lPeriod As Int64, ByVal pfnCompletionRoutine As Int64, ByVal lpArgToCompletionRoutine As Int64, ByVal fResume As Int64) As Int64
+    Private Declare Function SetWaitableTimer Lib "kernel32" (ByVal hTimer As Int64, ByRef lpDueTime As FILETIME, ByVal lPeriod As Int64, ByVal pfnCompletionRoutine As Int64, ByVal lpArgToCompletionRoutine As Int64, ByVal fResume As Int64) As Int64
     Private Declare Function CancelWaitableTimer Lib "kernel32" (ByVal hTimer As Int64) As Int64
     Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Int64) As Int64
     Private Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As Int64, ByVal dwMilliseconds As Int64) As Int64
-    Private Declare Function MsgWaitForMultipleObjects Lib "user32" (ByVal nCount As Int64, ByVal pHandles As Int64, ByVal fWaitAll As Int64, ByVal dwMilliseconds As Int64, ByVal dwWakeMask As Int64) As Int64
+    Private Declare Function MsgWaitForMultipleObjects Lib "user32" (ByVal nCount As Int64, ByRef pHandles As Int64, ByVal fWaitAll As Int64, ByVal dwMilliseconds As Int64, ByVal dwWakeMask As Int64) As Int64
     ''' <summary>
     ''' Blocks for lNumberOfSeconds while still pumping window messages, so the interface keeps
     ''' responding. It returns only once the timer is signalled.
@@ -45,7 +45,7 @@ Module Module1
         Dim tmpVal1 As Double, tmpVal2 As Double
         Dim twoPower32 As Double = 256.0# * 256.0# * 256.0# * 256.0#
         Dim ftime As FILETIME
-        Dim lName As String = System.Windows.Forms.Application.ProductName & "Timer"         'Make this unique in case the program crashes and the Timer is still active.
+        Dim lName As String = System.Windows.Forms.Application.ProductName & "Timer" & System.Guid.NewGuid().ToString("N")         'Make this unique in case the program crashes and the Timer is still active.
         Dim lTimerHandle As Int64 = CreateWaitableTimer(lpSemaphoreAttributes, bManualReset, lName)
         ' Only a newly created timer gets this first setting. When the name already exists, the
         ' call opens that timer instead.

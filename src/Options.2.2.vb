@@ -46,7 +46,7 @@ Partial Public Class options
                 If wasmuted = True Then
                     vSound.SetMute(True)
                 End If
-                vSound.SetVolume(CInt(pvolume))
+                vSound.SetVolume(CInt(pvolume * 100))
             Catch ex2 As Exception
 
             End Try

@@ -124,6 +124,7 @@ Public Class Soundctl
         Call GetVolumeControl2(lMixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MIXERCONTROL_CONTROLTYPE_VOLUME, m_Volume, CurrentVol)
         mixerClose(lMixer)
         Dim div As Int32 = m_Volume.lMaximum
+        If div = 0 Then Return 0
         ' Multiplying before dividing keeps whole-percent precision. A 16-bit value times 100
         ' stays inside Int32.
         Dim top As Int32 = CurrentVol * 100
@@ -144,11 +145,12 @@ Public Class Soundctl
         ret = mixerOpen(lMixer, 0, 0, 0, 0)
         If (ret = 0) Then
 
-            Call GetVolumeControl(lMixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MIXERCONTROL_CONTROLTYPE_VOLUME, m_Volume)
-            ' Level / 100 is floating-point, so 25 becomes 0.25, not 0. Example: maximum 65535
-            ' gives 16383.75, which Convert.ToInt32 rounds to 16384.
-            NewVolume = Convert.ToInt32(m_Volume.lMaximum * (Level / 100))
-            Call SetVolumeControl(lMixer, m_Volume, NewVolume)
+            If GetVolumeControl(lMixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, MIXERCONTROL_CONTROLTYPE_VOLUME, m_Volume) Then
+                ' Level / 100 is floating-point, so 25 becomes 0.25, not 0. Example: maximum 65535
+                ' gives 16383.75, which Convert.ToInt32 rounds to 16384.
+                NewVolume = Convert.ToInt32(m_Volume.lMaximum * (Level / 100))
+                Call SetVolumeControl(lMixer, m_Volume, NewVolume)
+            End If
             mixerClose(lMixer)
 
         End If
@@ -334,9 +336,10 @@ Public Class Soundctl
 
         If mixerOpen(hMixer, 0, 0, 0, 0) = MMSYSERR_NOERROR Then
 
-            GetVolumeControl(hMixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, ctrlType, ctlVol)
-            ' CInt(True) is -1 in VB, so muting writes -1 (all bits set) and unmuting writes 0.
-            SetVolumeControl(hMixer, ctlVol, CInt(boolMute))
+            If GetVolumeControl(hMixer, MIXERLINE_COMPONENTTYPE_DST_SPEAKERS, ctrlType, ctlVol) Then
+                ' CInt(True) is -1 in VB, so muting writes -1 (all bits set) and unmuting writes 0.
+                SetVolumeControl(hMixer, ctlVol, CInt(boolMute))
+            End If
             mixerClose(hMixer)
         End If
 
@@ -416,6 +419,8 @@ Public Class Soundctl
                 GetVolumeControl2 = False
 
             End If
+            Marshal.FreeCoTaskMem(mxlc.pamxctrl)
+            If Not GetVolumeControl2 Then Return False
             Dim myDetailsSize As Int32 = Marshal.SizeOf(GetType(MIXERCONTROLDETAILS))
             Dim myUnsignedSize As Int32 = Marshal.SizeOf(GetType(MIXERCONTROLDETAILS_UNSIGNED))
 
@@ -427,10 +432,15 @@ Public Class Soundctl
             mxcd.cbDetails = myUnsignedSize
 
             lRtn = mixerGetControlDetailsA(hmixer, mxcd, MIXER_GETCONTROLDETAILSF_VALUE)
-            ' The value is copied back out of the unmanaged buffer that the call filled.
-            mxcdU = CType(Marshal.PtrToStructure(mxcd.paDetails, GetType(MIXERCONTROLDETAILS_UNSIGNED)), MIXERCONTROLDETAILS_UNSIGNED)
+            If (lRtn = MMSYSERR_NOERROR) Then
+                ' The value is copied back out of the unmanaged buffer that the call filled.
+                mxcdU = CType(Marshal.PtrToStructure(mxcd.paDetails, GetType(MIXERCONTROLDETAILS_UNSIGNED)), MIXERCONTROLDETAILS_UNSIGNED)
 
-            vCurrentVol = mxcdU.dwValue
+                vCurrentVol = mxcdU.dwValue
+            Else
+                GetVolumeControl2 = False
+            End If
+            Marshal.FreeCoTaskMem(mxcd.paDetails)
 
             Return GetVolumeControl2
 

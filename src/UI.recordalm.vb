@@ -13,7 +13,13 @@ Public Class recordalm
         Try
             ' The MCI alias "capture" names this in-memory wave device; the record, save and close
             ' commands must use the same alias.
-            mciSendString("open new type waveaudio alias capture", Nothing, Nothing, Nothing)
+            If mciSendString("open new type waveaudio alias capture", Nothing, Nothing, Nothing) <> 0 Then
+                Label1.Text = "Recording failed."
+                bstop.Enabled = False
+                bplay.Enabled = recfilename <> ""
+                brecord.Checked = False
+                Return
+            End If
             mciSendString("record capture", Nothing, Nothing, Nothing)
             Label1.Text = "Recording..."
         Catch ex As Exception
@@ -41,12 +47,17 @@ Public Class recordalm
                 End If
                 ' The path is wrapped in quotes so spaces survive in the MCI command, and any
                 ' quote inside it is removed so it cannot end that argument early.
-                mciSendString("save capture """ & recfilename.Replace("""", "") & """", Nothing, Nothing, Nothing)
+                If mciSendString("save capture """ & recfilename.Replace("""", "") & """", Nothing, Nothing, Nothing) <> 0 Then
+                    recfilename = ""
+                End If
                 mciSendString("close capture", Nothing, Nothing, Nothing)
-                Label1.Text = "Recording saved."
+                Label1.Text = If(recfilename = "", "Recording failed.", "Recording saved.")
             Catch ex As Exception
-
+                mciSendString("close capture", Nothing, Nothing, Nothing)
+                recfilename = ""
+                Label1.Text = "Recording failed."
             End Try
+            bplay.Enabled = recfilename <> ""
             Timer1.Stop()
             Timer1.Dispose()
             pb.Visible = False
@@ -75,6 +86,14 @@ Public Class recordalm
     Private Sub bcancel_Click(sender As Object, e As EventArgs) Handles bcancel.Click
         DialogResult = DialogResult.Cancel
         Close()
+    End Sub
+
+    Private Sub recordalm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If brecord.Checked Then
+            Timer1.Stop()
+            mciSendString("close capture", Nothing, Nothing, Nothing)
+            brecord.Checked = False
+        End If
     End Sub
     Private Sub recordalm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ToolStripct.Renderer = New CustomRenderer

@@ -20,8 +20,8 @@ Public Class createalarm
     Private pvolume As Single
     Private moused As Boolean
     ''' <summary>
-    ''' True while createalarm_Load fills the controls, so daybttn_checkchg does not undo restored
-    ''' day choices or reset the quick-select box.
+    ''' True while createalarm_Load fills the controls or a save sets a one-off alarm's day, so
+    ''' daybttn_checkchg does not undo those day choices or reset the quick-select box.
     ''' </summary>
     Private loading As Boolean
     Public tasks() As System.Collections.Specialized.NameValueCollection
@@ -182,12 +182,21 @@ Public Class createalarm
                             itm.Name = t.type
                             Dim ico As Icon
                             If t.type = "file" Then
-                                ico = Icon.ExtractAssociatedIcon(t.location)
+                                If IO.File.Exists(t.location) Then
+                                    ico = Icon.ExtractAssociatedIcon(t.location)
+                                Else
+                                    ico = SystemIcons.Application
+                                End If
                                 imglisttasks.Images.Add(ico)
                             Else
                                 ' Tasks not marked "file" are web addresses, so they show the
                                 ' default browser's icon.
-                                ico = Icon.ExtractAssociatedIcon(defaultbrowser)
+                                Dim br As String = defaultbrowser()
+                                If IO.File.Exists(br) Then
+                                    ico = Icon.ExtractAssociatedIcon(br)
+                                Else
+                                    ico = SystemIcons.Application
+                                End If
                                 imglisttasks.Images.Add(ico)
                             End If
                             ' Each task's icon is the last image added, so list order and image
@@ -232,6 +241,7 @@ Public Class createalarm
             ' (0).
             If chkrepeat.Checked = False Then
                 .repeat = False
+                loading = True
                 Dim at As TimeSpan = alarmtime.Value.TimeOfDay
                 If at > Now.TimeOfDay Then
                     For Each tb As ToolStripButton In ts_days.Items
@@ -248,6 +258,7 @@ Public Class createalarm
                         tb.Checked = CInt(tb.Tag) = d
                     Next
                 End If
+                loading = False
             Else
                 .repeat = True
             End If
@@ -325,9 +336,16 @@ Public Class createalarm
                             My.Settings.tempalarms = New alist
                             My.Settings.tempalarms.alarms = New List(Of ctalarm)
                         End If
-                        ' Count + 1 keeps every assigned tempidx above zero, so it never looks
-                        ' like "no copy".
-                        b.tempidx = My.Settings.tempalarms.alarms.Count + 1
+                        ' One more than the highest tempidx in use keeps every assigned tempidx
+                        ' above zero, so it never looks like "no copy".
+                        Dim n As Integer = 0
+                        For Each ta As ctalarm In My.Settings.tempalarms.alarms
+                            If ta.tempidx > n Then n = ta.tempidx
+                        Next
+                        For Each ta As ctalarm In My.Settings.acalarms.alarms
+                            If ta.tempidx > n Then n = ta.tempidx
+                        Next
+                        b.tempidx = n + 1
                         My.Settings.tempalarms.alarms.Add(b)
                         a.tempidx = b.tempidx
                         My.Settings.acalarms.alarms.RemoveAt(editidx)
@@ -597,7 +615,11 @@ Public Class createalarm
         key = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\HTTP\shell\open\command", "", "Not Found").ToString
         Dim b() As String
         b = Split(key, """")
-        defaultbrowser = b(1)
+        If b.Length > 1 Then
+            defaultbrowser = b(1)
+        Else
+            defaultbrowser = key.Trim
+        End If
     End Function
 #End Region
 

@@ -223,6 +223,7 @@ Partial Public Class ctimermain
         End If
         ' With all fields at zero nothing starts and tsbstart stays unchecked.
         If ctudsec.Value = 0 And ctudmin.Value = 0 And ctudhour.Value = 0 Then
+            ticker.Stop()
             Exit Sub
         End If
         CType(ctudmin.Controls(1), TextBox).SelectionLength = 0
@@ -275,10 +276,10 @@ Partial Public Class ctimermain
                     If thr.ThreadState = Threading.ThreadState.Running Then
                         thr.Abort()
                     End If
-                    thr = New System.Threading.Thread(AddressOf wakeup)
-                    thr.IsBackground = True
-                    thr.Start()
                 End If
+                thr = New System.Threading.Thread(AddressOf wakeup)
+                thr.IsBackground = True
+                thr.Start()
             End If
         End If
         tsbstart.Checked = True
@@ -463,7 +464,9 @@ Partial Public Class ctimermain
                     End Try
                     ' The dial is cleared and its angles zeroed before the new sweep values are
                     ' set.
-                    visualization.piccircle.CreateGraphics().Clear(visualization.BackColor)
+                    Using g As System.Drawing.Graphics = visualization.piccircle.CreateGraphics()
+                        g.Clear(visualization.BackColor)
+                    End Using
                     visualization.piccircle.Invalidate()
                     newinc = 0
                     inc = 0
@@ -577,7 +580,9 @@ Partial Public Class ctimermain
             ctudhour.Value = restarttime.Hours + (restarttime.Days * 24)
         End If
 
-        visualization.piccircle.CreateGraphics().Clear(visualization.BackColor)
+        Using g As System.Drawing.Graphics = visualization.piccircle.CreateGraphics()
+            g.Clear(visualization.BackColor)
+        End Using
         visualization.piccircle.Invalidate()
         newinc = 0
         inc = 0

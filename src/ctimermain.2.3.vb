@@ -457,17 +457,20 @@ Partial Public Class ctimermain
     Private Sub sb_DrawItem(sender As Object, sbdevent As Windows.Forms.StatusBarDrawItemEventArgs) Handles sb.DrawItem
         If sbdevent.Panel.Name = "sbmode" Then
             Try
-                Dim s As New StringFormat
-                s.Alignment = StringAlignment.Near
-                s.LineAlignment = StringAlignment.Near
-                sbdevent.Graphics.DrawString("Mode:", sb.Font, Brushes.Black, sbdevent.Bounds, s)
+                Using s As New StringFormat
+                    s.Alignment = StringAlignment.Near
+                    s.LineAlignment = StringAlignment.Near
+                    sbdevent.Graphics.DrawString("Mode:", sb.Font, Brushes.Black, sbdevent.Bounds, s)
 
-                ' The mode name is drawn underlined and blue, placed just after the measured width
-                ' of "Mode: ".
-                Dim temp_mode As String = mode
-                Dim start_draw As Single
-                start_draw = sbdevent.Graphics.MeasureString("Mode: ", sb.Font).Width
-                sbdevent.Graphics.DrawString(temp_mode, New Font(sb.Font.Name, sb.Font.Size, FontStyle.Underline), Brushes.Blue, New RectangleF(sbdevent.Bounds.X + start_draw, sbdevent.Bounds.Y, sbdevent.Graphics.MeasureString(sbmode.Text, sb.Font).Width, sbdevent.Bounds.Height), s)
+                    ' The mode name is drawn underlined and blue, placed just after the measured width
+                    ' of "Mode: ".
+                    Dim temp_mode As String = mode
+                    Dim start_draw As Single
+                    start_draw = sbdevent.Graphics.MeasureString("Mode: ", sb.Font).Width
+                    Using f As New Font(sb.Font.Name, sb.Font.Size, FontStyle.Underline)
+                        sbdevent.Graphics.DrawString(temp_mode, f, Brushes.Blue, New RectangleF(sbdevent.Bounds.X + start_draw, sbdevent.Bounds.Y, sbdevent.Graphics.MeasureString(sbmode.Text, sb.Font).Width, sbdevent.Bounds.Height), s)
+                    End Using
+                End Using
             Catch ex As Exception
                 MessageBox.Show(ex.Message.ToString)
             End Try

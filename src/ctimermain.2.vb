@@ -566,15 +566,18 @@ Partial Public Class ctimermain
         Dim m As String = "Mode:"
         If sbdevent.Panel.Name = "sbmode" Then
             Try
-                Dim strfrmt As New StringFormat
-                strfrmt.Alignment = StringAlignment.Near
-                strfrmt.LineAlignment = StringAlignment.Near
-                sbdevent.Graphics.DrawString(m, sb.Font, Brushes.Black, sbdevent.Bounds, strfrmt)
-                ' The width is measured with a trailing space, so the mode text starts just past
-                ' "Mode: ".
-                Dim stringwidth As Single = sbdevent.Graphics.MeasureString("Mode: ", sb.Font).Width
+                Using strfrmt As New StringFormat
+                    strfrmt.Alignment = StringAlignment.Near
+                    strfrmt.LineAlignment = StringAlignment.Near
+                    sbdevent.Graphics.DrawString(m, sb.Font, Brushes.Black, sbdevent.Bounds, strfrmt)
+                    ' The width is measured with a trailing space, so the mode text starts just past
+                    ' "Mode: ".
+                    Dim stringwidth As Single = sbdevent.Graphics.MeasureString("Mode: ", sb.Font).Width
 
-                sbdevent.Graphics.DrawString(mode, New Font(sb.Font.Name, sb.Font.Size, FontStyle.Underline), Brushes.Blue, New RectangleF(sbdevent.Bounds.X + stringwidth, sbdevent.Bounds.Y, sbdevent.Graphics.MeasureString(sbmode.Text, sb.Font).Width, sbdevent.Bounds.Height), strfrmt)
+                    Using ulfont As New Font(sb.Font.Name, sb.Font.Size, FontStyle.Underline)
+                        sbdevent.Graphics.DrawString(mode, ulfont, Brushes.Blue, New RectangleF(sbdevent.Bounds.X + stringwidth, sbdevent.Bounds.Y, sbdevent.Graphics.MeasureString(sbmode.Text, sb.Font).Width, sbdevent.Bounds.Height), strfrmt)
+                    End Using
+                End Using
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message.ToString)

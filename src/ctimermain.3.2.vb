@@ -442,17 +442,18 @@ Partial Public Class ctimermain
     Private Sub sb_DrawItem(sender As Object, sbdevent As StatusBarDrawItemEventArgs) Handles sb.DrawItem
         If sbdevent.Panel.Name = "sbmode" Then
             Try
-                Dim sf As New StringFormat()
-                sf.Alignment = StringAlignment.Near
-                sf.LineAlignment = StringAlignment.Near
+                Using sf As New StringFormat(), ulfont As New Font(sb.Font.Name, sb.Font.Size, FontStyle.Underline)
+                    sf.Alignment = StringAlignment.Near
+                    sf.LineAlignment = StringAlignment.Near
 
-                'Draw the label
-                sbdevent.Graphics.DrawString("Mode:", Me.sb.Font, Brushes.Black, sbdevent.Bounds, sf)
-                Dim lblwidth As Single
-                lblwidth = sbdevent.Graphics.MeasureString("Mode: ", sb.Font).Width
-                ' The mode text is drawn underlined in blue, offset by the width of "Mode: "
-                ' including the space, so it reads as a link.
-                sbdevent.Graphics.DrawString(mode, New Font(sb.Font.Name, sb.Font.Size, FontStyle.Underline), Brushes.Blue, New RectangleF(sbdevent.Bounds.X + lblwidth, sbdevent.Bounds.Y, sbdevent.Graphics.MeasureString(sbmode.Text, sb.Font).Width, sbdevent.Bounds.Height), sf)
+                    'Draw the label
+                    sbdevent.Graphics.DrawString("Mode:", Me.sb.Font, Brushes.Black, sbdevent.Bounds, sf)
+                    Dim lblwidth As Single
+                    lblwidth = sbdevent.Graphics.MeasureString("Mode: ", sb.Font).Width
+                    ' The mode text is drawn underlined in blue, offset by the width of "Mode: "
+                    ' including the space, so it reads as a link.
+                    sbdevent.Graphics.DrawString(mode, ulfont, Brushes.Blue, New RectangleF(sbdevent.Bounds.X + lblwidth, sbdevent.Bounds.Y, sbdevent.Graphics.MeasureString(sbmode.Text, sb.Font).Width, sbdevent.Bounds.Height), sf)
+                End Using
             Catch ex As Exception
                 MessageBox.Show(ex.Message.ToString)
             End Try

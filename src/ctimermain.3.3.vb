@@ -29,10 +29,13 @@ Partial Public Class ctimermain
         For Each pv In My.Application.CommandLineArgs
             If pv.ToLower.StartsWith(pvalue) Then
                 pas = pv.Remove(0, pvalue.Length)
-                Dim pp As String() = Split(pas, ":")
-                ctudhour.Value = pp(0)
-                ctudmin.Value = pp(1)
-                ctudsec.Value = pp(2)
+                Try
+                    Dim pp As String() = Split(pas, ":")
+                    ctudhour.Value = pp(0)
+                    ctudmin.Value = pp(1)
+                    ctudsec.Value = pp(2)
+                Catch
+                End Try
             End If
         Next
 
@@ -282,15 +285,17 @@ Partial Public Class ctimermain
                 With fullscreen
                     Dim i As Single = .Height / 2
 
-                    Dim newfont As Font
+                    Dim newfont As Font = Nothing
                     Dim w As Integer
                     ' Starts at half the form height in pixels and shrinks 1 px per pass until the
                     ' widest sample for the mode fits. A 1080-high form tries 539 px first. An
                     ' unrecognised mode measures zero width and stops after one pass.
                     Do
                         i -= 1
+                        Dim prevfont As Font = newfont
                         newfont = New Font(.lbldigits.Font.FontFamily, i, GraphicsUnit.Pixel)
                         .lbldigits.Font = newfont
+                        If prevfont IsNot Nothing Then prevfont.Dispose()
                         Dim gg As Graphics = .lbldigits.CreateGraphics()
                         Dim sizeMyString As SizeF
 
@@ -302,6 +307,7 @@ Partial Public Class ctimermain
                             Case "alarmclock"
                                 sizeMyString = gg.MeasureString("10:00 AM", .lbldigits.Font)
                         End Select
+                        gg.Dispose()
                         w = sizeMyString.Width
                     Loop Until w < .Width
 
@@ -530,7 +536,7 @@ Partial Public Class ctimermain
     Function stb(ByRef strm As System.IO.Stream) As Byte()
 
         Dim byte_array_length As Integer = Convert.ToInt32(strm.Length)
-        Dim byte_array As Byte() = New Byte(byte_array_length) {}
+        Dim byte_array As Byte() = New Byte(byte_array_length - 1) {}
         strm.Read(byte_array, 0, byte_array_length)
         strm.Close()
         Return byte_array

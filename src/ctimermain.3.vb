@@ -309,6 +309,7 @@ Partial Public Class ctimermain
 
                     'run until digit texts align with screen and reduce size by 1 every time
                     Dim size As Single = .Height / 2
+                    Dim prevfl As Font = Nothing
                     ' Starts at half the form height in pixels and shrinks by 1 px until the
                     ' mode's widest sample string fits the form width. For a 1080-high form the
                     ' first try is 539 px. Once size reaches zero the Font constructor throws,
@@ -317,6 +318,8 @@ Partial Public Class ctimermain
                         size -= 1
                         Dim fl As New Font(.lbldigits.Font.FontFamily, size, GraphicsUnit.Pixel)
                         .lbldigits.Font = fl
+                        If Not IsNothing(prevfl) Then prevfl.Dispose()
+                        prevfl = fl
                         Dim g As Graphics = .lbldigits.CreateGraphics
 
                         Select Case My.Settings.mode
@@ -328,6 +331,7 @@ Partial Public Class ctimermain
                             Case "alarmclock"
                                 s = g.MeasureString("10:00 AM", .lbldigits.Font)
                         End Select
+                        g.Dispose()
                         pix = s.Width
                     Loop Until pix < .Width
                     'set text to center
@@ -395,7 +399,7 @@ Partial Public Class ctimermain
             mwaketime = (cdalarmtime.AddSeconds(-30)).ToFileTime
             ' The wake thread is restarted only if it was already running. A stopped or absent
             ' thread stays that way.
-            If Not IsNothing(thr) AndAlso thr.ThreadState = Threading.ThreadState.Running Then
+            If Not IsNothing(thr) AndAlso thr.IsAlive Then
                 thr.Abort()
                 If mwaketime >= 30 Then ''interference from other thread (thr) using cpu cycles while reloading value
                     thr = New Thread(AddressOf wakeup)
@@ -415,7 +419,7 @@ Partial Public Class ctimermain
             cdalarmtime = (Now.AddSeconds(Convert.ToInt32((ctudhour.Value * 3600) + (ctudmin.Value * 60) + ctudsec.Value)))
             cdtimer.SetTime(Convert.ToInt32((ctudhour.Value * 3600) + (ctudmin.Value * 60) + ctudsec.Value))
             mwaketime = (cdalarmtime.AddSeconds(-30)).ToFileTime
-            If Not IsNothing(thr) AndAlso thr.ThreadState = Threading.ThreadState.Running Then
+            If Not IsNothing(thr) AndAlso thr.IsAlive Then
                 thr.Abort()
                 If mwaketime >= 30 Then ''interference from other thread (thr) using cpu cycles while reloading value
                     thr = New Thread(AddressOf wakeup)
@@ -435,7 +439,7 @@ Partial Public Class ctimermain
             cdalarmtime = (Now.AddSeconds(Convert.ToInt32((ctudhour.Value * 3600) + (ctudmin.Value * 60) + ctudsec.Value)))
             cdtimer.SetTime(Convert.ToInt32((ctudhour.Value * 3600) + (ctudmin.Value * 60) + ctudsec.Value))
             mwaketime = (cdalarmtime.AddSeconds(-30)).ToFileTime
-            If Not IsNothing(thr) AndAlso thr.ThreadState = Threading.ThreadState.Running Then
+            If Not IsNothing(thr) AndAlso thr.IsAlive Then
                 thr.Abort()
                 If mwaketime >= 30 Then ''interference from other thread (thr) using cpu cycles while reloading value
                     thr = New Thread(AddressOf wakeup)

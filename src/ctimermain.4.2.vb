@@ -88,7 +88,10 @@ Partial Public Class ctimermain
     Private Sub mnupref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupref.Click
         TopMost = False
         visualization.TopMost = False
-        options.StartPosition = FormStartPosition.CenterParent
+        If Not traypref Then
+            options.StartPosition = FormStartPosition.CenterParent
+        End If
+        traypref = False
         options.ShowDialog(Me)
 
         ' While full screen is open, its load routine reruns so it picks up the changed options.
@@ -308,8 +311,11 @@ Partial Public Class ctimermain
         addpresets(stime, True)
     End Sub
 
+    Private traypref As Boolean
+
     Private Sub mnutraypref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnutraypref.Click
         options.StartPosition = FormStartPosition.CenterScreen
+        traypref = True
         mnupref.PerformClick()
     End Sub
 
@@ -365,12 +371,14 @@ Partial Public Class ctimermain
         Dim avg As Double
         Dim sum As Double
         Dim bmp As Bitmap = New Bitmap(pnlct.Width, pnlct.Height)
-        pnlct.DrawToBitmap(bmp, pnlct.Bounds)
+        pnlct.DrawToBitmap(bmp, New Rectangle(0, 0, pnlct.Width, pnlct.Height))
         Dim rect2 As Rectangle
         ' The sample spans from the left edge of the hour label to the right edge of the seconds
         ' label, at the hour label's height.
         Dim rect As Rectangle = New Rectangle(lblhr.Location.X, lblhr.Location.Y, lblsec.Right - lblhr.Left, lblhr.Height)
-        bmp = CropBitmap(rect, bmp)
+        Dim fullbmp As Bitmap = bmp
+        bmp = CropBitmap(rect, fullbmp)
+        fullbmp.Dispose()
         ' Calculate the new rectangle
         rect2 = New Rectangle(0, 0, bmp.Width, bmp.Height)
 
@@ -624,7 +632,7 @@ Partial Public Class ctimermain
         Else
             TopMost = True
         End If
-        visualization.TopMost = True
+        visualization.TopMost = visualization.mnuontop.Checked
     End Sub
 
     ''' <summary>

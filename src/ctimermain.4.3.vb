@@ -62,7 +62,7 @@ Partial Public Class ctimermain
     Private Sub mnupref_Click(sender As System.Object, e As System.EventArgs)
         Me.TopMost = False
         visualization.TopMost = False
-        options.StartPosition = FormStartPosition.CenterParent
+        If sender IsNot mnutraypref Then options.StartPosition = FormStartPosition.CenterParent
         options.ShowDialog(Me)
         ' Options may change what the fullscreen view and background show. The fullscreen form is
         ' refreshed and reloaded, and the digit contrast is recomputed.
@@ -100,6 +100,7 @@ Partial Public Class ctimermain
         ToolStripManager.Merge(ts, ToolStripct)
     End Sub
     Private Sub mnumodeac_Click(sender As Object, e As EventArgs)
+        ToolStripManager.RevertMerge(ToolStripsw)
         ToolStripManager.RevertMerge(ToolStripct)
         My.Settings.mode = "alarmclock"
         Dim myitem As ToolStripMenuItem
@@ -243,7 +244,7 @@ Partial Public Class ctimermain
     End Sub
     Private Sub mnutraypref_Click(sender As Object, e As EventArgs) Handles mnutraypref.Click
         options.StartPosition = FormStartPosition.CenterScreen
-        mnupref.PerformClick()
+        mnupref_Click(sender, e)
     End Sub
     Private Sub mnutrayabout_Click(sender As Object, e As EventArgs) Handles mnutrayabout.Click
         Me.TopMost = False
@@ -294,7 +295,7 @@ Partial Public Class ctimermain
         ' A Bitmap made from just a width and height is 32bpp ARGB, so each pixel is four bytes
         ' and the stride has no padding.
         Dim bmp As New Bitmap(pnlct.Width, pnlct.Height)
-        pnlct.DrawToBitmap(bmp, pnlct.Bounds)
+        pnlct.DrawToBitmap(bmp, New Rectangle(Point.Empty, pnlct.Size))
 
         Dim cropBmp As Bitmap
         ' The strip runs from the left edge of lblhr to the right edge of lblsec, at lblhr's
@@ -322,6 +323,7 @@ Partial Public Class ctimermain
 
         cropBmp.UnlockBits(bmpdta)
         cropBmp.Dispose()
+        bmp.Dispose()
         bmpdta = Nothing
 
         brightness = avg / rgbAvg.Length
@@ -528,7 +530,7 @@ Partial Public Class ctimermain
         Else
             Me.TopMost = True
         End If
-        visualization.TopMost = True
+        visualization.TopMost = visualization.mnuontop.Checked
     End Sub
     Private Sub addlabel(lbl As String, Optional fromclick As Boolean = False)
         If IsNothing(My.Settings.labels) Then

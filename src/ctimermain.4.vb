@@ -114,9 +114,10 @@ Partial Public Class ctimermain
     End Sub
 
     Private Sub mnulabels_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Reload picks up labels saved since the settings were last read. The menu is cleared only
-        ' when labels exist, so an empty list leaves the current items.
-        My.Settings.Reload()
+        ' The labels are read again from the stored settings to pick up labels saved since they
+        ' were last read. The menu is cleared only when labels exist, so an empty list leaves the
+        ' current items.
+        My.Settings.labels = New My.MySettings().labels
         If IsNothing(My.Settings.labels) = False Then
             If My.Settings.labels.Count <> 0 Then
                 mnulabels.DropDownItems.Clear()

@@ -226,7 +226,7 @@ Partial Public Class ctimermain
             If wasmuted = True Then
                 vsound.SetMute(False)
             End If
-            pvolume = vsound.GetVolume
+            pvolume = vsound.GetVolume / 100
             vsound.SetVolume(volume)
         End Try
 
@@ -247,12 +247,17 @@ Partial Public Class ctimermain
             If wasmuted = True Then
                 vsound.SetMute(True)
             End If
-            vsound.SetVolume(CInt(pvolume))
+            vsound.SetVolume(CInt(pvolume * 100))
         End Try
 
     End Sub
 
+    Private lastalarmcheck As DateTime = DateTime.MinValue
+
     Private Sub tmralarmclock2_Elapsed(sender As System.Object, e As System.Timers.ElapsedEventArgs)
+        Dim checknow As DateTime = Now
+        Dim checkfrom As DateTime = If(lastalarmcheck = DateTime.MinValue, checknow.AddSeconds(-1), lastalarmcheck)
+        lastalarmcheck = checknow
         If curralm Is Nothing Then
             ' An empty alarm stands in until one matches, so curralm is never Nothing below.
             curralm = New ctalarm
@@ -295,11 +300,10 @@ Partial Public Class ctimermain
                     Dim item As ctalarm = My.Settings.acalarms.alarms(i)
                     With item       'need to match alarm to day as well
                         Dim alarmtime As DateTime = New DateTime(Now.Year, Now.Month, Now.Day, item.time.Hour, item.time.Minute, 0)
-                        ' This matches only while the clock's long time string equals the alarm's
-                        ' hour and minute with seconds at zero. A tick must therefore land inside
-                        ' that one second. The weekday is also checked against today's culture
-                        ' abbreviation.
-                        If .enabled = True And alarmtime.ToLongTimeString = DateTime.Now.ToLongTimeString And .days.Contains(Format(Date.Today, "ddd")) Then
+                        ' This matches when the alarm's hour and minute, with seconds at zero,
+                        ' fall after the previous tick and up to this one. The weekday is also
+                        ' checked against today's culture abbreviation.
+                        If .enabled = True And alarmtime > checkfrom And alarmtime <= checknow And .days.Contains(Format(Date.Today, "ddd")) Then
                             matchedalarm = True
                             matchedidx = i
                             curralm = My.Settings.acalarms.alarms(i)

@@ -468,7 +468,7 @@ Partial Public Class ctimermain
                                     Dim cdtm As DateTime = Date.Now
                                     Dim dy As DateTime = cdtm.AddDays(sdncnt)
 
-                                    acnddt = New DateTime(dy.Year, dy.Month, dy.Day, acnddt.Hour, acnddt.Minute, acnddt.Second + 1)
+                                    acnddt = New DateTime(dy.Year, dy.Month, dy.Day, acnddt.Hour, acnddt.Minute, acnddt.Second).AddSeconds(1)
 
                                     Dim entdt As DateTime = acnddt
                                     Dim nwtm As DateTime = Now

@@ -12,11 +12,11 @@ Partial Public Class ctimermain
         MsgBox("Help coming soon.", , "Help")
     End Sub
     ''' <summary>
-    ''' End terminates the process right after Close returns, even if closing was cancelled.
+    ''' End terminates the process right after Close returns, unless closing was cancelled.
     ''' </summary>
     Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs)
         Me.Close()
-        End
+        If Me.IsDisposed Then End
     End Sub
     Private Sub ctimermain_Activated(sender As Object, e As EventArgs)
         ' Controls(1) is cast to TextBox, so a different child order would throw
@@ -173,6 +173,10 @@ Partial Public Class ctimermain
         Catch ex As Exception
         End Try
 
+        ' An all-zero time exits before tsbstart is checked, so no countdown, progress or alarm is
+        ' set up.
+        If ctudsec.Value = 0 And ctudmin.Value = 0 And ctudhour.Value = 0 Then Exit Sub
+
         If My.Settings.ticksound Then
             Try
                 ' A tickname other than 0 or 1 leaves the previous SoundLocation in place.
@@ -186,10 +190,6 @@ Partial Public Class ctimermain
             Catch ex As Exception
             End Try
         End If
-
-        ' An all-zero time exits before tsbstart is checked, so no countdown, progress or alarm is
-        ' set up.
-        If ctudsec.Value = 0 And ctudmin.Value = 0 And ctudhour.Value = 0 Then Exit Sub
 
         With ctudmin.Controls(1)
             CType(ctudmin.Controls(1), TextBox).SelectionLength = 0
@@ -438,7 +438,9 @@ Partial Public Class ctimermain
                 Catch ex As Exception
                 End Try
                 With visualization.piccircle
-                    .CreateGraphics.Clear(visualization.BackColor)
+                    Using g As System.Drawing.Graphics = .CreateGraphics
+                        g.Clear(visualization.BackColor)
+                    End Using
                     .Invalidate()
                     newinc = 0
                     inc = 0
@@ -539,7 +541,9 @@ Partial Public Class ctimermain
         End If
         ' The circle is cleared and its angles are zeroed until the next start recomputes them.
         With visualization.piccircle
-            .CreateGraphics.Clear(visualization.BackColor)
+            Using g As System.Drawing.Graphics = .CreateGraphics
+                g.Clear(visualization.BackColor)
+            End Using
             .Invalidate()
             newinc = 0
             inc = 0

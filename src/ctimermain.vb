@@ -65,7 +65,7 @@ Partial Public Class ctimermain
     Public Shared Function GetPixelColor(ByVal x As Integer, ByVal y As Integer, ByVal ctrl As Control) As Color
         Dim pixelDeviceContext As IntPtr = GetDC(ctrl.Handle)
         Dim pixelColorRef As UInteger = GetPixel(pixelDeviceContext, x, y)
-        ReleaseDC(IntPtr.Zero, pixelDeviceContext)
+        ReleaseDC(ctrl.Handle, pixelDeviceContext)
         ' GetPixel returns a COLORREF laid out as 0x00BBGGRR, so red is the low byte. For example,
         ' 0x00336699 gives R=0x99, G=0x66 and B=0x33.
         Return Color.FromArgb(CInt(pixelColorRef And &HFFL), CInt(pixelColorRef And &HFF00L) >> 8, CInt(pixelColorRef And &HFF0000L) >> 16)
@@ -503,7 +503,9 @@ Partial Public Class ctimermain
                     ' The old ring is cleared before the restart recomputes newinc, inc and
                     ' startangle for the new run.
                     With visualization.piccircle
-                        .CreateGraphics.Clear(visualization.BackColor)
+                        Using g As Graphics = .CreateGraphics
+                            g.Clear(visualization.BackColor)
+                        End Using
                         .Invalidate()
                         newinc = 0
                         inc = 0
@@ -614,7 +616,9 @@ Partial Public Class ctimermain
             ctudhour.Value = restarttime.Hours + restarttime.Days * 24
         End If
         With visualization.piccircle
-            .CreateGraphics.Clear(visualization.BackColor)
+            Using g As Graphics = .CreateGraphics
+                g.Clear(visualization.BackColor)
+            End Using
             .Invalidate()
             newinc = 0
             inc = 0

@@ -87,7 +87,7 @@ Public Class fullscreen
         Me.BackColor = My.Settings.digitbgcol
         buttons.Visible = My.Settings.fsbuttons
 
-        Dim ftime As Font
+        Dim ftime As Font = Nothing
 
         Dim gfx As Graphics
         Dim lblsize As SizeF
@@ -95,8 +95,10 @@ Public Class fullscreen
         Dim k As Integer
         Do
             fontsize -= 1
+            Dim prevfont As Font = ftime
             ftime = New Font(lbldigits.Font.FontFamily, fontsize, GraphicsUnit.Pixel)
             lbldigits.Font = ftime
+            If prevfont IsNot Nothing Then prevfont.Dispose()
             gfx = lbldigits.CreateGraphics()
 
             ' With any other mode lblsize stays at zero width, so the loop ends after one pass.
@@ -111,6 +113,7 @@ Public Class fullscreen
 
             ' The width is rounded to a whole number before it is compared with the form width.
             k = lblsize.Width
+            gfx.Dispose()
         Loop Until k < Me.Width
         ' Centre the label using its size after AutoSize has applied the new font.
         ptloc.X = Me.Width / 2 - lbldigits.Width / 2
@@ -156,7 +159,7 @@ Public Class fullscreen
 
     End Sub
 
-    Private Sub Button1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles bttnexit.PreviewKeyDown
+    Private Sub Button1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles bttnexit.PreviewKeyDown, Button1.PreviewKeyDown
         Select Case e.KeyCode
             Case Keys.Enter, Keys.Space, Keys.Left, Keys.Up, _
                  Keys.Right, Keys.Down

@@ -169,9 +169,12 @@ Public Class fullscreen
         ' tries 539 pixels. If the mode matches none of the cases, the measured width stays 0, so
         ' the loop stops after one pass.
         Dim xcoord As Integer, ycoord As Integer, maxwid As Integer, digitsize As Single = (Me.Height / 2), digitsSizeF As SizeF
+        Dim prevFont As Font = Nothing
         Do
             digitsize -= 1
             lbldigits.Font = New Font(lbldigits.Font.FontFamily, digitsize, GraphicsUnit.Pixel)
+            If prevFont IsNot Nothing Then prevFont.Dispose()
+            prevFont = lbldigits.Font
             With lbldigits.CreateGraphics()
                 Select Case My.Settings.mode
                     Case "stopwatch"
@@ -183,6 +186,7 @@ Public Class fullscreen
 
                 End Select
 
+                .Dispose()
             End With
             maxwid = digitsSizeF.Width
         Loop Until maxwid < Me.Width

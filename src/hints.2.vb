@@ -27,9 +27,9 @@ Public Class hints
             l1 = Label1 : l2 = Label2
             Timer1.Interval = 50
             Dim r As New Random
-            ' The upper bound is exclusive, so the first tip is 0 to Count minus 2; with 5 tips, 0
-            ' to 3.
-            tip1 = r.Next(0, tiplist.Count - 1)
+            ' The upper bound is exclusive, so the first tip is 0 to Count minus 1; with 5 tips, 0
+            ' to 4.
+            tip1 = r.Next(0, tiplist.Count)
 
             With Label1
                 .Location = New Point(0, 0)

@@ -72,6 +72,7 @@ Public Class hints
 
             chkstartup.Checked = My.Settings.hints
         Catch ex As Exception
+            chkstartup.Checked = My.Settings.hints
             Close()
         End Try
     End Sub

@@ -9,6 +9,10 @@ Partial Class marquee
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing AndAlso tmrscroll IsNot Nothing Then
+                tmrscroll.Stop()
+                tmrscroll.Dispose()
+            End If
         Finally
             MyBase.Dispose(disposing)
         End Try

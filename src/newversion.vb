@@ -27,6 +27,14 @@ Public Class newversion
     End Sub
 
     Private Sub Client_DownloadFileCompleted(sender As Object, e As AsyncCompletedEventArgs) Handles Client.DownloadFileCompleted
+        If e.Cancelled OrElse e.Error IsNot Nothing Then
+            Me.Cursor = Cursors.Default
+            pnlprogress.Visible = False
+            Cancel_Button.Enabled = True
+            bttnupdate.Enabled = True
+            MessageBox.Show("The download could not be completed. Please try again later.", "Download Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
         ProgressBar1.Value = 100
         Me.Cursor = Cursors.Default
         Dim result As Integer = MessageBox.Show("Click OK to close the program and install the new version.", "Download Complete", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)

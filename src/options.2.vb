@@ -13,7 +13,7 @@ Partial Public Class options
     Public Shared Function GetPixelColor(ByVal x As Integer, ByVal y As Integer) As System.Drawing.Color
         Dim hdc As IntPtr = GetDC(My.Forms.options.pnlsample.Handle)
         Dim pixel As UInt32 = GetPixel(hdc, x, y)
-        ReleaseDC(IntPtr.Zero, hdc)
+        ReleaseDC(My.Forms.options.pnlsample.Handle, hdc)
         Return Color.FromArgb((pixel And &HFFL), (pixel And &HFF00L) \
             &H100L, (pixel And &HFF0000L) \ &H10000L)
     End Function
@@ -269,7 +269,11 @@ Partial Public Class options
                         newitem.Name = ct.type
                         Dim newimg As Icon
                         If ct.type = "file" Then
-                            newimg = Icon.ExtractAssociatedIcon(ct.location)
+                            If File.Exists(ct.location) Then
+                                newimg = Icon.ExtractAssociatedIcon(ct.location)
+                            Else
+                                newimg = SystemIcons.Application
+                            End If
                             imglisttasks.Images.Add(newimg)
                         Else
                             ' Tasks that are not files take the default browser's icon.
@@ -295,7 +299,9 @@ Partial Public Class options
     Private Sub bttnstop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bttnstop.Click
         mplayer.Ctlcontrols.stop()
         mplayer.URL = Nothing
-        player.Stop()
+        If Not player Is Nothing Then
+            player.Stop()
+        End If
     End Sub
     Private Function disclr(ByVal clr As Color) As Color
         ' The channels are widened to Integer before adding, since three Byte values can sum to

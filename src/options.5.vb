@@ -9,7 +9,7 @@ Partial Public Class options
 
         Dim pixel As UInteger = GetPixel(hdc, x, y)
         ' Release the resource!
-        ReleaseDC(IntPtr.Zero, hdc)
+        ReleaseDC(options.pnlsample.Handle, hdc)
         ' GetPixel returns a COLORREF laid out as 0x00BBGGRR, so red is the low byte and blue the
         ' third. For example, 0x00336699 gives R=&H99, G=&H66, B=&H33.
         Dim color_ As Color = Color.FromArgb(CInt((pixel And &HFF)), CInt((pixel And &HFF00)) >> 8, CInt((pixel And &HFF0000)) >> 16)
@@ -198,6 +198,10 @@ Partial Public Class options
                     End If
                 Next
             Else
+                For i As Integer = soundarray.Count - 1 To 0 Step -1
+                    Dim s As soundlist = CType(soundarray(i), soundlist)
+                    If s.Name = "<File>" Or s.Name = "<Recorded>" Then soundarray.RemoveAt(i)
+                Next
                 If My.Settings.recorded Then
                     frec = New soundlist("<Recorded>", My.Settings.asound)
                     soundarray.Add(frec)

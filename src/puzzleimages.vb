@@ -60,6 +60,7 @@ Public Class puzzleimages
 
     Private Sub rbttn_mouseclick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
         chkrandom.Checked = False
+        CType(sender, RadioButton).Checked = True
     End Sub
 
     Private Sub puzzleimages_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown

@@ -369,7 +369,7 @@ Partial Public Class ctimermain
             ' only if it was running when the time changed.
             mwaketime = cdalarmtime.AddSeconds(-30).ToFileTime
             If Not IsNothing(thr) Then
-                If thr.ThreadState = Threading.ThreadState.Running Then
+                If thr.IsAlive Then
                     thr.Abort()
                     If mwaketime >= 30 Then
                         thr = New Threading.Thread(AddressOf wakeup)
@@ -391,7 +391,7 @@ Partial Public Class ctimermain
             cdtimer.SetTime(((ctudhour.Value * 3600) + (ctudmin.Value * 60) + (ctudsec.Value)))
             mwaketime = cdalarmtime.AddSeconds(-30).ToFileTime
             If Not IsNothing(thr) Then
-                If thr.ThreadState = Threading.ThreadState.Running Then
+                If thr.IsAlive Then
                     thr.Abort()
                     If mwaketime >= 30 Then
                         thr = New Threading.Thread(AddressOf wakeup)
@@ -413,7 +413,7 @@ Partial Public Class ctimermain
             cdtimer.SetTime(((ctudhour.Value * 3600) + (ctudmin.Value * 60) + (ctudsec.Value)))
             mwaketime = cdalarmtime.AddSeconds(-30).ToFileTime
             If Not IsNothing(thr) Then
-                If thr.ThreadState = Threading.ThreadState.Running Then
+                If thr.IsAlive Then
                     thr.Abort()
                     If mwaketime >= 30 Then
                         thr = New Threading.Thread(AddressOf wakeup)

@@ -274,6 +274,7 @@ Partial Public Class ctimermain
 
 
         If ctudsec.Value = 0 And ctudmin.Value = 0 And ctudhour.Value = 0 Then
+            ticker.Stop()
             Exit Sub
         End If
         CType(ctudmin.Controls(1), TextBox).SelectionLength = 0
@@ -318,8 +319,8 @@ Partial Public Class ctimermain
             mwaketime = cdalarmtime.AddSeconds(-30).ToFileTime
 
 
-            If mwaketime >= 30 AndAlso Not IsNothing(thr) Then
-                If thr.ThreadState = Threading.ThreadState.Running Then
+            If mwaketime >= 30 Then
+                If Not IsNothing(thr) AndAlso thr.IsAlive Then
                     thr.Abort()
 
                 End If

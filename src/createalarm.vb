@@ -684,7 +684,7 @@ Public Class createalarm
                 SendMessageW(Me.Handle, WM_APPCOMMAND, Handle, New IntPtr(APPCOMMAND_VOLUME_MUTE))
             End If
         Catch ex As Exception
-            pvolume = vSound.GetVolume
+            pvolume = vSound.GetVolume / 100
             wasmuted = vSound.GetMute
             If wasmuted Then
                 vSound.SetMute(False)
@@ -719,7 +719,7 @@ Public Class createalarm
             If wasmuted Then
                 vSound.SetMute(True)
             End If
-            vSound.SetVolume(CInt(pvolume))
+            vSound.SetVolume(CInt(pvolume * 100))
         End Try
     End Sub
 

@@ -208,7 +208,7 @@ Partial Public Class ctimermain
                 vsound.SetMute(False)
             End If
 
-            pvolume = vsound.GetVolume
+            pvolume = vsound.GetVolume / 100
 
             vsound.SetVolume(volume)
 
@@ -232,7 +232,7 @@ Partial Public Class ctimermain
                 vsound.SetMute(True)
             End If
 
-            vsound.SetVolume(pvolume)
+            vsound.SetVolume(CInt(pvolume * 100))
 
         End Try
 

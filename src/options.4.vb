@@ -105,7 +105,7 @@ Partial Public Class options
             ' Errors in the fallback are swallowed, so pvolume and wasmuted keep their previous
             ' values.
             Try
-                pvolume = vSound.GetVolume
+                pvolume = vSound.GetVolume / 100
                 wasmuted = vSound.GetMute
                 If wasmuted = True Then
                     vSound.SetMute(False)
@@ -152,7 +152,7 @@ Partial Public Class options
                 If wasmuted = True Then
                     vSound.SetMute(True)
                 End If
-                vSound.SetVolume(pvolume)
+                vSound.SetVolume(CInt(pvolume * 100))
             Catch ex2 As Exception
 
             End Try

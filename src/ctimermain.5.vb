@@ -237,12 +237,17 @@ Partial Public Class ctimermain
         End Try
 
     End Sub
+    Private lastalarmcheck As DateTime = DateTime.MinValue
+
     ''' <summary>
     ''' Runs on each timer tick. While snoozing, it only counts down to the snooze time. Otherwise
     ''' it scans the alarm list for one due now. If nothing fires, it recomputes the next alarm for
     ''' the labels. acalarmsounding stops a fired alarm from being started again on later ticks.
     ''' </summary>
     Private Sub tmralarmclock2_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmralarmclock2.Elapsed
+        Dim checknow As DateTime = Now
+        Dim checkfrom As DateTime = If(lastalarmcheck = DateTime.MinValue, checknow.AddSeconds(-1), lastalarmcheck)
+        lastalarmcheck = checknow
         If curralm Is Nothing Then curralm = New ctalarm
 
         Dim aclmidx As Integer
@@ -280,16 +285,16 @@ Partial Public Class ctimermain
                 'check time
                 With al
 
-                    ' Seconds are fixed at 0, so the long-time-string comparison below matches
-                    ' only while the clock shows second 0 of the alarm minute. For example, an
-                    ' alarm at 07:30 matches only during 07:30:00, so the tick interval must not
-                    ' skip that second.
+                    ' Seconds are fixed at 0, so the comparison below matches on the one tick
+                    ' that comes after the previous tick and at or after second 0 of the alarm
+                    ' minute. For example, an alarm at 07:30 matches on the first tick from
+                    ' 07:30:00 on, even when a delayed tick skips that second.
                     Dim alarmdtime As New DateTime(Now.Year, Now.Month, Now.Day, .time.Hour, .time.Minute, 0)
 
 
                     ' Format(Date.Today, "ddd") gives the current culture's short day name, so
                     ' stored days must use the same culture's abbreviations to match.
-                    If .enabled = True And alarmdtime.ToLongTimeString = Date.Now.ToLongTimeString And .days.Contains(Format(Date.Today, "ddd")) Then
+                    If .enabled = True And alarmdtime > checkfrom And alarmdtime <= checknow And .days.Contains(Format(Date.Today, "ddd")) Then
                         acalm = True
                         aclmidx = x
                         curralm = My.Settings.acalarms.alarms(x)

@@ -16,7 +16,8 @@ Public Class addurltask
         itm.Tag = url
         itm.Name = "url"
         ' The icon is the last image added, so list order and image order stay paired.
-        lv.SmallImageList.Images.Add(Icon.ExtractAssociatedIcon(createalarm.defaultbrowser()))
+        Dim br As String = createalarm.defaultbrowser()
+        lv.SmallImageList.Images.Add(If(IO.File.Exists(br), Icon.ExtractAssociatedIcon(br), SystemIcons.Application))
         itm.ImageIndex = lv.SmallImageList.Images.Count - 1
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()

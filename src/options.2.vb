@@ -277,7 +277,8 @@ Partial Public Class options
                             imglisttasks.Images.Add(newimg)
                         Else
                             ' Tasks that are not files take the default browser's icon.
-                            newimg = Icon.ExtractAssociatedIcon(createalarm.defaultbrowser())
+                            Dim br As String = createalarm.defaultbrowser()
+                            newimg = If(File.Exists(br), Icon.ExtractAssociatedIcon(br), SystemIcons.Application)
                             imglisttasks.Images.Add(newimg)
                         End If
                         ' Exactly one icon is added per task, so the last image index belongs to

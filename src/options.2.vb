@@ -205,6 +205,12 @@ Partial Public Class options
         Dim seltm As Object = New Object
         With comboSounds
             Dim chstr As String
+            ' A file or recorded entry from an earlier load of this dialog goes before the saved one
+            ' is added.
+            For i As Integer = soundarray.Count - 1 To 0 Step -1
+                Dim s As soundlist = CType(soundarray(i), soundlist)
+                If s.Name = "<File>" Or s.Name = "<Recorded>" Then soundarray.RemoveAt(i)
+            Next
             If My.Settings.soundfromfile = False And My.Settings.recorded = False Then
                 chstr = My.Settings.asound
                 For Each sitm As soundlist In soundarray

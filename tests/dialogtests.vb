@@ -24,6 +24,24 @@ Public Class dialogtests
             Assert.Equal({names(0), names(6)}, a.days)
             Assert.Equal("rooster", a.asound)
             Assert.False(a.soundfromfile)
+
+            ' A one-time alarm is saved for the one day it is due, also when the only day left
+            ' checked comes before that day.
+            settings.acalarms = Nothing
+            Dim d As Integer = Now.DayOfWeek
+            Dim t As Date = If(d = 0, Today, Today.AddMinutes(23 * 60 + 59))
+            Dim due As Integer = If(t.TimeOfDay > Now.TimeOfDay, d, (d + 1) Mod 7)
+            said = drive(Sub() main.tsbcreatealarm.PerformClick(),
+                         Sub(f As createalarm)
+                             Dim days = f.ts_days.Items.Cast(Of ToolStripButton).ToList
+                             days(0).Checked = True
+                             days.Skip(1).ToList.ForEach(Sub(b) b.Checked = False)
+                             f.chkrepeat.Checked = False
+                             f.alarmtime.Value = t
+                             f.Button1.PerformClick()
+                         End Sub)
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
+            Assert.Equal({names(due)}, New Global.cooltimer.My.MySettings().acalarms.alarms.Single.days)
         Finally
             settings.acalarms = before
             settings.Save()
@@ -70,7 +88,8 @@ Public Class dialogtests
     Public Sub CloneAddsACopyOnlyUpToTheFreeEditionsTwoAlarms()
         Dim before As alist = settings.acalarms
         settings.acalarms = New alist With {.alarms = New List(Of ctalarm) From {
-            New ctalarm With {.name = "work", .enabled = True, .time = New Date(2024, 1, 1, 6, 30, 0), .days = {"Mon", "Tue"}, .asound = "birds", .snoozedur = 5, .snoozerep = 3, .marqueecolor = "Red"}}}
+            New ctalarm With {.name = "work", .enabled = True, .time = New Date(2024, 1, 1, 6, 30, 0), .days = {"Mon", "Tue"}, .asound = "birds", .snoozedur = 5, .snoozerep = 3, .marqueecolor = "Red",
+                              .tasks = New List(Of ctalarm.taskstruct) From {New ctalarm.taskstruct With {.name = "moved", .location = "/nonexistent/moved.sh", .type = "file"}}}}}
         Try
             Dim said = drive(Sub() main.tsbmanagealarms.PerformClick(),
                              Sub(m As managealarms)
@@ -92,6 +111,7 @@ Public Class dialogtests
             Assert.Equal({"work", "copy"}, saved.Select(Function(a) a.name))
             Assert.Equal({"Mon", "Tue"}, saved(1).days)
             Assert.Equal("birds", saved(1).asound)
+            Assert.Equal("/nonexistent/moved.sh", saved(1).tasks.Single.location)
         Finally
             settings.acalarms = before
             settings.Save()

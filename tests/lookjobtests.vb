@@ -278,6 +278,7 @@ Public Class lookjobtests
                                          While True
                                              Dim c As HttpListenerContext = http.GetContext
                                              Dim body As Byte() = If(c.Request.Url.AbsolutePath = "/setup.exe", New Byte(199999) {}, Text.Encoding.ASCII.GetBytes(served))
+                                             If c.Request.Url.AbsolutePath = "/missing.exe" Then c.Response.StatusCode = 404
                                              c.Response.ContentLength64 = body.Length
                                              c.Response.OutputStream.Write(body, 0, body.Length)
                                              c.Response.Close()
@@ -316,6 +317,17 @@ Public Class lookjobtests
             Assert.Equal(url & "setup.exe", Web_update.Downuri)
             Assert.Contains("99.0.0.0", nv.lblnversion.Text)
             File.Delete(Path.Combine(Path.GetTempPath, "ctimer.exe"))
+
+            ' A failed download says so and leaves the dialog to try again.
+            Web_update.Downuri = url & "missing.exe"
+            Dim failed As List(Of String) = answer(Sub()
+                                                       nv.bttnupdate.PerformClick()
+                                                       pump(3000)
+                                                   End Sub, "Cancel")
+            Assert.Contains(failed, Function(s) s.StartsWith("Download Failed"))
+            Assert.True(nv.bttnupdate.Enabled)
+            Web_update.Downuri = url & "setup.exe"
+
             Dim said As List(Of String) = answer(Sub()
                                                      nv.bttnupdate.PerformClick()
                                                      Assert.True(nv.pnlprogress.Visible)

@@ -272,6 +272,9 @@ Public Class mainwindowtests
         Dim al As New ctalarm With {.enabled = True, .name = "tea", .time = due, .days = {Format(due, "ddd")}, .asound = "beepalarm", .snooze = True, .snoozedur = 5, .snoozerep = 3, .repeat = False, .autovol = False}
         settings.acalarms = New alist With {.alarms = New List(Of ctalarm) From {al}}
         Try
+            ' The window is busy across the alarm's second, so no tick falls inside it.
+            ui.waitfor(Function() Now >= New Date(due.Year, due.Month, due.Day, due.Hour, due.Minute, 0).AddMilliseconds(-300), 65000)
+            Threading.Thread.Sleep(1500)
             Assert.True(ui.waitfor(Function() m.sbstatus.Text = "Alarm sounding (tea)", 65000), m.sbstatus.Text)
             Assert.True(m.pnlac.Visible)
             Assert.True(m.tsbsnooze.Enabled)
@@ -333,6 +336,14 @@ Public Class mainwindowtests
             ui.answer(Sub() f.Show())
             Assert.True(f.tmralarmclock2.Enabled)
             Assert.Equal({0D, 0D, 5D}, {f.ctudhour.Value, f.ctudmin.Value, f.ctudsec.Value})
+
+            ' A preset without all three fields still lets the window start.
+            cmd.SetValue(app, New ReadOnlyCollection(Of String)({"/preset=5"}))
+            f.tmralarmclock2.Dispose()
+            f.Dispose()
+            f = New ctimermain
+            ui.answer(Sub() f.Show())
+            Assert.True(f.tmralarmclock2.Enabled)
         Finally
             cmd.SetValue(app, Nothing)
             f.tmralarmclock2.Dispose()

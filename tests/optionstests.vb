@@ -49,7 +49,8 @@ Public Class optionstests
         Dim loc As Point = main.Location
         settings.ct_volume = 40
         settings.ontop = True
-        settings.countdowntasks = New tasklist With {.a = New List(Of cdtask) From {New cdtask With {.name = "timer", .location = GetType(options).Assembly.Location, .type = "file"}}}
+        settings.countdowntasks = New tasklist With {.a = New List(Of cdtask) From {New cdtask With {.name = "timer", .location = GetType(options).Assembly.Location, .type = "file"},
+                                                                             New cdtask With {.name = "moved", .location = "/nonexistent/moved.sh", .type = "file"}}}
         settings.Save()
         Dim vol, tasks As Integer, ontop As Boolean
         Dim seen = drive(Sub() main.mnupref.PerformClick(), Sub(o As options)

@@ -4,9 +4,9 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Issue 9, jobs 1-6: the visualization window, full screen, the window background image, the
-''' look (magnifier, colour pick, opacity, button style), hints and the update check, each driven
-''' through the main window as a user drives it; and the countdown the ring rests on.
+''' The visualization window, full screen, the window background image, the look (magnifier,
+''' colour pick, opacity, button style), hints and the update check, each driven through the main
+''' window as a user drives it; and the countdown the ring rests on.
 ''' </summary>
 Public Class lookjobtests
 

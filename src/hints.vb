@@ -45,7 +45,7 @@ Public Class hints
 
             ' An empty tips file gives index 0 here, and reading it throws, so the catch closes
             ' the dialog.
-            tip1 = generate.Next(0, CInt(tiplist.Count))
+            tip1 = generate.Next(0, tiplist.Count)
 
             With Label1
 
@@ -57,7 +57,7 @@ Public Class hints
 
             Dim tip2 As Integer = tip1 + 1
 
-            If tip2 > CInt(tiplist.Count) - 1 Then tip2 = 0
+            If tip2 > tiplist.Count - 1 Then tip2 = 0
 
             With Label2
 
@@ -68,7 +68,7 @@ Public Class hints
             End With
 
             ' From here tip1 is the index of the tip already loaded into the waiting label.
-            tip1 = CInt(tip2)
+            tip1 = tip2
 
             chkstartup.Checked = My.Settings.hints
         Catch ex As Exception
@@ -96,7 +96,7 @@ Public Class hints
             Timer1.Stop()
             tip1 += 1
 
-            If tip1 > CInt(tiplist.Count) - 1 Then tip1 = 0
+            If tip1 > tiplist.Count - 1 Then tip1 = 0
 
             ' The label just pushed out gets the following tip and is parked left of the panel
             ' before roles swap.

@@ -16,8 +16,7 @@ Public Class addurltask
         itm.Tag = url
         itm.Name = "url"
         ' The icon is the last image added, so list order and image order stay paired.
-        Dim br As String = createalarm.defaultbrowser()
-        lv.SmallImageList.Images.Add(If(IO.File.Exists(br), Icon.ExtractAssociatedIcon(br), SystemIcons.Application))
+        lv.SmallImageList.Images.Add(createalarm.fileicon(createalarm.defaultbrowser()))
         itm.ImageIndex = lv.SmallImageList.Images.Count - 1
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()

@@ -182,21 +182,12 @@ Public Class createalarm
                             itm.Name = t.type
                             Dim ico As Icon
                             If t.type = "file" Then
-                                If IO.File.Exists(t.location) Then
-                                    ico = Icon.ExtractAssociatedIcon(t.location)
-                                Else
-                                    ico = SystemIcons.Application
-                                End If
+                                ico = fileicon(t.location)
                                 imglisttasks.Images.Add(ico)
                             Else
                                 ' Tasks not marked "file" are web addresses, so they show the
                                 ' default browser's icon.
-                                Dim br As String = defaultbrowser()
-                                If IO.File.Exists(br) Then
-                                    ico = Icon.ExtractAssociatedIcon(br)
-                                Else
-                                    ico = SystemIcons.Application
-                                End If
+                                ico = fileicon(defaultbrowser)
                                 imglisttasks.Images.Add(ico)
                             End If
                             ' Each task's icon is the last image added, so list order and image
@@ -338,14 +329,7 @@ Public Class createalarm
                         End If
                         ' One more than the highest tempidx in use keeps every assigned tempidx
                         ' above zero, so it never looks like "no copy".
-                        Dim n As Integer = 0
-                        For Each ta As ctalarm In My.Settings.tempalarms.alarms
-                            If ta.tempidx > n Then n = ta.tempidx
-                        Next
-                        For Each ta As ctalarm In My.Settings.acalarms.alarms
-                            If ta.tempidx > n Then n = ta.tempidx
-                        Next
-                        b.tempidx = n + 1
+                        b.tempidx = My.Settings.tempalarms.alarms.Concat(My.Settings.acalarms.alarms).Max(Function(ta) ta.tempidx) + 1
                         My.Settings.tempalarms.alarms.Add(b)
                         a.tempidx = b.tempidx
                         My.Settings.acalarms.alarms.RemoveAt(editidx)
@@ -620,6 +604,15 @@ Public Class createalarm
         Else
             defaultbrowser = key.Trim
         End If
+    End Function
+
+    ''' <summary>
+    ''' The icon of the file at path; the application's icon when there is no such file, as for a
+    ''' task whose file was moved or a browser command that names no file.
+    ''' </summary>
+    Public Shared Function fileicon(ByVal path As String) As Icon
+        If IO.File.Exists(path) Then Return Icon.ExtractAssociatedIcon(path)
+        Return SystemIcons.Application
     End Function
 #End Region
 

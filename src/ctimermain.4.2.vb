@@ -88,10 +88,7 @@ Partial Public Class ctimermain
     Private Sub mnupref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupref.Click
         TopMost = False
         visualization.TopMost = False
-        If Not traypref Then
-            options.StartPosition = FormStartPosition.CenterParent
-        End If
-        traypref = False
+        If sender IsNot mnutraypref Then options.StartPosition = FormStartPosition.CenterParent
         options.ShowDialog(Me)
 
         ' While full screen is open, its load routine reruns so it picks up the changed options.
@@ -311,12 +308,9 @@ Partial Public Class ctimermain
         addpresets(stime, True)
     End Sub
 
-    Private traypref As Boolean
-
     Private Sub mnutraypref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnutraypref.Click
         options.StartPosition = FormStartPosition.CenterScreen
-        traypref = True
-        mnupref.PerformClick()
+        mnupref_Click(sender, e)
     End Sub
 
     Private Sub mnutrayabout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnutrayabout.Click

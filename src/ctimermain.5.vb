@@ -237,6 +237,7 @@ Partial Public Class ctimermain
         End Try
 
     End Sub
+
     Private lastalarmcheck As DateTime = DateTime.MinValue
 
     ''' <summary>

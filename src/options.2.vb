@@ -275,16 +275,11 @@ Partial Public Class options
                         newitem.Name = ct.type
                         Dim newimg As Icon
                         If ct.type = "file" Then
-                            If File.Exists(ct.location) Then
-                                newimg = Icon.ExtractAssociatedIcon(ct.location)
-                            Else
-                                newimg = SystemIcons.Application
-                            End If
+                            newimg = createalarm.fileicon(ct.location)
                             imglisttasks.Images.Add(newimg)
                         Else
                             ' Tasks that are not files take the default browser's icon.
-                            Dim br As String = createalarm.defaultbrowser()
-                            newimg = If(File.Exists(br), Icon.ExtractAssociatedIcon(br), SystemIcons.Application)
+                            newimg = createalarm.fileicon(createalarm.defaultbrowser())
                             imglisttasks.Images.Add(newimg)
                         End If
                         ' Exactly one icon is added per task, so the last image index belongs to

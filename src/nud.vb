@@ -129,8 +129,8 @@ Public Class nud
     End Sub
 
     ''' <summary>
-    ''' Text that parses as an integer is applied at once. A number above Maximum reverts to oldval;
-    ''' for example, with Maximum 59, typing 75 restores the previous value.
+    ''' Text that parses as an integer is applied at once. A number above Maximum or below Minimum
+    ''' reverts to oldval; for example, with Maximum 59, typing 75 restores the previous value.
     ''' </summary>
     Protected Overrides Sub OnTextBoxTextChanged(source As Object, e As EventArgs)
 
@@ -140,7 +140,7 @@ Public Class nud
         ntosse = Int32.TryParse(txt.Text, gpm)
         If ntosse Then
 
-            If Not gpm <= Maximum Then
+            If gpm > Maximum Or gpm < Minimum Then
                 gpm = CInt(oldval)
             End If
             ' While a key is down bNoZero is True, so this padding is skipped mid-typing.

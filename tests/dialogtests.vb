@@ -204,7 +204,7 @@ Public Class dialogtests
     End Sub
 
     <Fact>
-    Public Sub TypedNumberAboveMaximumKeepsTheLastValue()
+    Public Sub TypedNumberOutOfRangeKeepsTheLastValue()
         Using n As New nud With {.Minimum = 0, .Maximum = 59, .Value = 30}
             Dim tb As TextBox = CType(n.Controls(1), TextBox)
             Dim type = Sub(key As Keys, text As String)
@@ -213,6 +213,9 @@ Public Class dialogtests
                        End Sub
             type(Keys.D7, "7")
             type(Keys.D5, "75")
+            Assert.Equal(7D, n.Value)
+            type(Keys.OemMinus, "-")
+            type(Keys.D5, "-5")
             Assert.Equal(7D, n.Value)
         End Using
     End Sub

@@ -6,11 +6,12 @@ Public Class images
     Dim pnl As Panel
     Dim oidx As Integer
     ''' <summary>
-    ''' Cancel puts back the picture shown on opening. It is done here, before Dispose: Mono closes
-    ''' the dialog as soon as the Cancel button sets DialogResult, before the button's Click runs.
+    ''' Cancel, or the close box, puts back the picture shown on opening. It is done here, before
+    ''' Dispose: Mono closes the dialog as soon as the Cancel button sets DialogResult, before the
+    ''' button's Click runs.
     ''' </summary>
     Private Sub images_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        If DialogResult = Windows.Forms.DialogResult.Cancel Then pnl.BackgroundImage = Panel1.Controls(oidx).BackgroundImage
+        If DialogResult <> Windows.Forms.DialogResult.OK Then pnl.BackgroundImage = Panel1.Controls(oidx).BackgroundImage
         Dispose()
     End Sub
 

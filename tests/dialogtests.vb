@@ -196,6 +196,17 @@ Public Class dialogtests
 
             Assert.DoesNotContain(said, Function(s) s.StartsWith("threw"))
             Assert.Contains(saved, {main.pnlct.BackgroundImage, main.pnlac.BackgroundImage, main.pnlsw.BackgroundImage})
+            ' the close box puts it back as Cancel does
+            Dim hovered As Image = Nothing
+            drive(Sub() main.mnubgimg.PerformClick(),
+                  Sub(f As images)
+                      Dim other As Control = f.Panel1.Controls((settings.bgimg + 1) Mod f.Panel1.Controls.Count)
+                      hovered = other.BackgroundImage
+                      raise(other, "OnMouseHover", EventArgs.Empty)
+                      raise(other, "OnMouseLeave", EventArgs.Empty)
+                      f.Close()
+                  End Sub)
+            Assert.DoesNotContain(hovered, {main.pnlct.BackgroundImage, main.pnlac.BackgroundImage, main.pnlsw.BackgroundImage})
         Finally
             main.pnlct.BackgroundImage = before(0)
             main.pnlac.BackgroundImage = before(1)
